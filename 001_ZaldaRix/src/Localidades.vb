@@ -1,0 +1,34 @@
+Friend Class Localidades
+    ''' <summary>
+    ''' Neither event carries the chosen item; handlers must read it from Lista.
+    ''' </summary>
+    Friend Event Seleccionado()
+    Friend Event Cancelar()
+
+    ''' <summary>
+    ''' Every close request is cancelled and reported as Cancelar, so the form never closes itself;
+    ''' the caller must hide or dispose it.
+    ''' </summary>
+    Private Sub Municipios_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        e.Cancel = True
+        RaiseEvent Cancelar()
+    End Sub
+
+    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles Button2.Click
+        RaiseEvent Cancelar()
+    End Sub
+
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
+        RaiseEvent Seleccionado()
+    End Sub
+
+    Private Sub Lista_DoubleClick(sender As System.Object, e As System.EventArgs) Handles Lista.DoubleClick
+        RaiseEvent Seleccionado()
+    End Sub
+
+    Private Sub Lista_KeyUp(sender As System.Object, e As System.Windows.Forms.KeyEventArgs) Handles Lista.KeyUp
+        If e.KeyCode = Keys.Enter Then
+            RaiseEvent Seleccionado()
+        End If
+    End Sub
+End Class

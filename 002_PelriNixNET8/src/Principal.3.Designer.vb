@@ -1,0 +1,54 @@
+Partial Class Principal
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents BUmbralNivelGrises As TrackBar
+    Friend WithEvents BZeroBrillo As Button
+    Friend WithEvents BZeroContraste As Button
+    Friend WithEvents BZeroColor As Button
+    Friend WithEvents BZeroMatiz As Button
+    Friend WithEvents BZeroRojos As Button
+    Friend WithEvents BZeoriVerdes As Button
+    Friend WithEvents BZeroAzules As Button
+    Friend WithEvents LabelBrillo As Label
+    Friend WithEvents LabelContraste As Label
+    Friend WithEvents LabelColor As Label
+    Friend WithEvents LabelBoreMascara As Label
+    Friend WithEvents BordeMascara As ComboBox
+    Friend WithEvents LabelRellenoMascara As Label
+    Friend WithEvents RellenoMascara As ComboBox
+    Friend WithEvents LabelTamañoPincel As Label
+    Friend WithEvents LabelSencibilidadAuto As Label
+    Friend WithEvents LabelMatiz As Label
+    Friend WithEvents BMatiz As TrackBar
+    Friend WithEvents BUmbralAmplitudGrises As TrackBar
+    Friend WithEvents LabelUmbralAmplitud As Label
+    Friend WithEvents LabelGanacia2 As Label
+    Friend WithEvents LabelGanacia1 As Label
+    Friend WithEvents LabelAzules As Label
+    Friend WithEvents LabelVerdes As Label
+    Friend WithEvents LabelRojos As Label
+    Friend WithEvents LabelGanacia3 As Label
+    Friend WithEvents LabelUmbralBrillo As Label
+    Friend WithEvents LabelUmbralNivel As Label
+    Friend WithEvents SuavizarPixelado As CheckBox
+    Friend WithEvents Label6 As Label
+    Friend WithEvents Timer1 As Timer
+    Friend WithEvents BAumentarGrosor As Button
+    Friend WithEvents BDisminuirGrosor As Button
+    Friend WithEvents BInvertirMascara As Button
+    Friend WithEvents LabelEstirar As Label
+    Friend WithEvents LabelTamañoY As Label
+    Friend WithEvents LabelTamañoX As Label
+    Friend WithEvents LabelTamaño As Label
+    Friend WithEvents BAutoUmbral As Button
+    Friend WithEvents BCogerMuestra2 As Button
+    Friend WithEvents Timer2 As Timer
+    Friend WithEvents Timer3 As Timer
+    Friend WithEvents LabelMascara As Label
+    Friend WithEvents BDelante As Button
+    Friend WithEvents BDetras As Button
+    Friend WithEvents MenuArchivo As ToolStripMenuItem
+    Friend WithEvents MenuCargar As ToolStripMenuItem
+    Friend WithEvents MenuGuardar As ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As ToolStripSeparator
+End Class
