@@ -434,7 +434,7 @@ Partial Public Class Principal
         ' Effects are always reapplied to a fresh copy of MapaOrigen, so they never stack from one
         ' call to the next.
         Mapa = New ZaldaRix.K2Drawing.ImagenARGB(MapaOrigen)
-        For M As Integer = 0 To Mascaras.Items.Count
+        For M As Integer = 0 To Mascaras.Items.Count - 1
             ' Slots 1 to 7 are brightness, contrast, colour, hue and the red, green and blue
             ' gains, as stored by GuardaControlesMascara.
             Mapa.AplicaEfectos(Mascara(M), New Point(LX, LY),
@@ -465,6 +465,7 @@ Partial Public Class Principal
                     Llamada = Mid(Llamada, 1, T - 1) & Mid(Llamada, T + 1)
                 End If
             Next
+            Timer4.Start()
         End If
         ResultadoBloqueado = False
     End Sub
@@ -525,6 +526,7 @@ Partial Public Class Principal
         If Posicion <= 15 Then
             MascarasActivas = True
             Timer1.Start()
+            Timer3.Start()
             Mascaras.Items.Add("Mascara " & Posicion)
             Mascaras.SelectedIndex = Posicion
             MascaraSeleccionada = Posicion

@@ -726,7 +726,7 @@ Partial Public Class Principal
     Private Sub BSubir_Click(sender As Object, e As EventArgs) Handles BSubir.MouseDown
 
         If MascarasActivas Then
-            UltimoMovimientoMascara = Movimientos.Subir
+            UltimoMovimientoMascara = Movimientos.Arriba
             MueveMascara()
 
 
@@ -739,7 +739,7 @@ Partial Public Class Principal
     End Sub
     Private Sub BBajar_Click(sender As Object, e As EventArgs) Handles BBajar.MouseDown
         If MascarasActivas Then
-            UltimoMovimientoMascara = Movimientos.Bajar
+            UltimoMovimientoMascara = Movimientos.Abajo
             MueveMascara()
             Timer2.Start()
         Else
@@ -751,7 +751,7 @@ Partial Public Class Principal
     End Sub
     Private Sub BDerecha_Click(sender As Object, e As EventArgs) Handles BDerecha.MouseDown
         If MascarasActivas Then
-            UltimoMovimientoMascara = Movimientos.IDerecha
+            UltimoMovimientoMascara = Movimientos.Derecha
             MueveMascara()
             Timer2.Start()
         Else
@@ -763,7 +763,7 @@ Partial Public Class Principal
     End Sub
     Private Sub BIzquierda_Click(sender As Object, e As EventArgs) Handles BIzquierda.MouseDown
         If MascarasActivas Then
-            UltimoMovimientoMascara = Movimientos.IzquierdaD
+            UltimoMovimientoMascara = Movimientos.Izquierda
             MueveMascara()
             Timer2.Start()
         Else

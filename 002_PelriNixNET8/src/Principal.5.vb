@@ -275,7 +275,7 @@ Partial Public Class Principal
         ' The count is capped at 20, so once full the newest snapshot always lands in slot 20.
         If NumeroDesacer(M) > 20 Then
             NumeroDesacer(M) = 20
-            For I = 0 To 14
+            For I = 0 To 19
                 MascaraDesacer(M, I) = MascaraDesacer(M, I + 1)
                 For J = 0 To 22
                     ControlesMascaraDesacer(M, I, J) = ControlesMascaraDesacer(M, I + 1, J)
@@ -608,7 +608,7 @@ Partial Public Class Principal
                 AnchoByte = 6
             End If
             Bits = AnchoByte - 1
-            Ultimo = CInt(Int((MaxX + 1) / AnchoByte + 0.999) * Bits - 1)
+            Ultimo = CInt(Int((MaxX + 1) / AnchoByte + 0.999) * AnchoByte - 1)
             For Y = 0 To MaxY Step PasoY
                 Linea = ""
                 ContadorX = 0
@@ -658,7 +658,7 @@ Partial Public Class Principal
             ' Vertical bytes: each byte covers eight rows of one column, with the top row in bit
             ' 0.
             Ultimo = MaxX
-            For Y = 0 To CInt(Int((MaxY + 1) / 8 + 0.999) * 7) Step 8
+            For Y = 0 To CInt(Int((MaxY + 1) / 8 + 0.999) * 8 - 1) Step 8
                 Linea = ""
                 ContadorY = 0
                 For X = 0 To Ultimo

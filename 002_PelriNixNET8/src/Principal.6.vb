@@ -48,7 +48,7 @@ Partial Public Class Principal
         LGStream = New MemoryStream
 
 
-        For i = 1 To 10  'Identificacion del fichero PelriNix
+        For i = 1 To 8  'Identificacion del fichero PelriNix
             LGStream.WriteByte(Asc(Mid("PelriNix", i, 1)))
         Next
 
@@ -357,7 +357,7 @@ Partial Public Class Principal
             LGStream.WriteByte(0)
 
             Aux = Textos(j).Fuente   'Guardo Texto Fuente
-            For i = 1 To Aux.Length
+            For i = 1 To Len(Aux)
                 LGStream.WriteByte(Asc(Mid(Aux, i, 1)))
             Next
             LGStream.WriteByte(0)
