@@ -1,0 +1,129 @@
+Imports PelriNix.NET8
+Imports ZaldaRix.K2Drawing
+
+Public Class PrincipalResultadoTests
+
+    Private Shared Function Relleno(P As Principal) As ComboBox
+        Return Lee(P, "RellenoMascara")
+    End Function
+
+    ''' <summary>Añade una mascara y pinta a mano un circulo de radio 10 en (X, Y) del cuadro 1.</summary>
+    Friend Shared Sub PintaMascara(P As Principal, X As Integer, Y As Integer)
+        CType(Lee(P, "BAñadirMascara"), Button).PerformClick()
+        CType(Lee(P, "OMascaraManualSumar"), RadioButton).Checked = True
+        Dim Cuadro1 As Rectangle = Lee(P, "Cuadro1")
+        Raton(P, "MouseDown", Cuadro1.X + X, Cuadro1.Y + Y)
+        Raton(P, "MouseUp", Cuadro1.X + X, Cuadro1.Y + Y)
+    End Sub
+
+    <Fact>
+    Public Sub ElUmbralEnciendeLaMitadOscura()
+        Using P As Principal = PrincipalConImagen()
+            Desliza(Lee(P, "BUmbralNivelGrises"), 60)
+            Assert.True(Pixel(P, 100, 128))
+            Assert.False(Pixel(P, 380, 128))
+            Relleno(P).SelectedIndex = 2
+            Assert.False(Pixel(P, 100, 128))
+            Relleno(P).SelectedIndex = 3
+            Assert.True(Pixel(P, 100, 128))
+            Assert.False(Pixel(P, 380, 128))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LaBandaDeUmbralAclaraLaSeleccionDeFormaOrdenada()
+        Using P As Principal = PrincipalConImagen()
+            ' El gris de 128 en medio de una banda de 100 a 150 se enciende en parte.
+            Dim Mapa As ImagenARGB = Lee(P, "MapaOrigen")
+            For Y As Integer = 0 To 255
+                For X As Integer = 0 To 479
+                    Mapa.Pixel(X, Y) = New ColorARGB(255, 128, 128, 128)
+                Next
+            Next
+            Desliza(Lee(P, "BUmbralAmplitudGrises"), 25)
+            Desliza(Lee(P, "BUmbralNivelGrises"), 61)
+            Dim Encendidos As Integer = 0
+            For Y As Integer = 0 To 254 Step 2
+                For X As Integer = 0 To 478 Step 2
+                    If Pixel(P, X, Y) Then Encendidos += 1
+                Next
+            Next
+            Assert.InRange(Encendidos, 240 * 128 \ 4, 240 * 128 * 3 \ 4)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LasMascarasSeAplicanEnOrdenConRellenoYBorde()
+        Using P As Principal = PrincipalConImagen()
+            Relleno(P).SelectedIndex = 4
+            Assert.True(Pixel(P, 380, 200))
+            PintaMascara(P, 100, 100)
+            Relleno(P).SelectedIndex = 5
+            Assert.False(Pixel(P, 100, 100))
+            Assert.True(Pixel(P, 380, 200))
+            ' NOT sobre la mascara 0 apagada: se enciende.
+            Relleno(P).SelectedIndex = 6
+            Assert.False(Pixel(P, 100, 100))
+            CType(Lee(P, "Mascaras"), ComboBox).SelectedIndex = 0
+            Relleno(P).SelectedIndex = 0
+            CType(Lee(P, "Mascaras"), ComboBox).SelectedIndex = 1
+            Assert.True(Pixel(P, 100, 100))
+            Assert.False(Pixel(P, 380, 200))
+            ' Solo el borde: el centro apagado y el contorno encendido.
+            Relleno(P).SelectedIndex = 0
+            CType(Lee(P, "BordeMascara"), ComboBox).SelectedIndex = 1
+            Assert.False(Pixel(P, 100, 100))
+            Assert.True(Pixel(P, 110, 100) Or Pixel(P, 108, 100))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnTextoEntraEnElResultadoYSeSeleccionaConElRaton()
+        Using P As Principal = PrincipalConImagen()
+            Dim Cuadro2 As Rectangle = Lee(P, "Cuadro2")
+            Raton(P, "MouseMove", Cuadro2.X + 40, Cuadro2.Y + 40)
+            Raton(P, "MouseUp", Cuadro2.X + 40, Cuadro2.Y + 40)
+            Dim Editor As Form = Lee(P, "FormatoTexto")
+            CType(Lee(Editor, "T1"), TextBox).Text = "HOLA"
+            Dim Encendido As Point = Point.Empty
+            For Y As Integer = 40 To 80 Step 2
+                For X As Integer = 40 To 120 Step 2
+                    If Pixel(P, X, Y) Then Encendido = New Point(X, Y)
+                Next
+            Next
+            Assert.NotEqual(Point.Empty, Encendido)
+            Dim MascaraTexto As Mascara = CType(Lee(P, "MascaraTextos"), Mascara())(1)
+            Dim Tocado As Point = Point.Empty
+            For Y As Integer = 40 To 80
+                For X As Integer = 40 To 120
+                    If MascaraTexto.Pixel(X, Y) Then Tocado = New Point(X, Y)
+                Next
+            Next
+            Raton(P, "MouseMove", Cuadro2.X + Tocado.X, Cuadro2.Y + Tocado.Y)
+            Assert.True(Lee(P, "EditarTexto"))
+            ' Un texto vaciado se borra al cerrar el editor.
+            CType(Lee(Editor, "T1"), TextBox).Text = ""
+            CType(Lee(Editor, "Button1"), Button).PerformClick()
+            Assert.Equal(0, CInt(Lee(P, "TotalTextos")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ElResultadoEditadoAManoSobreviveHastaDesbloquear()
+        Using P As Principal = PrincipalConImagen()
+            CType(Lee(P, "BEditarResultado"), Button).PerformClick()
+            Dim Editor As Form = Lee(P, "EdicionResultado")
+            Dim Posicion As Point = Lee(Editor, "Posicion")
+            Raton(Editor, "MouseDown", Posicion.X + 2 + 5 * 10, Posicion.Y + 2 + 5 * 10)
+            Raton(Editor, "MouseUp", Posicion.X + 2 + 5 * 10, Posicion.Y + 2 + 5 * 10)
+            Editor.Close()
+            Assert.True(Pixel(P, 20, 20))
+            CType(Lee(P, "LCDVerdeNegro"), ToolStripMenuItem).PerformClick()
+            Assert.True(Pixel(P, 20, 20))
+            Responde(DialogResult.Yes)
+            CType(Lee(P, "BDesbloquearResultado"), Button).PerformClick()
+            Assert.False(Pixel(P, 20, 20))
+        End Using
+    End Sub
+
+End Class
