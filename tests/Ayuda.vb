@@ -43,12 +43,15 @@ Friend Module Ayuda
         Llama(Barra, "OnScroll", EventArgs.Empty)
     End Sub
 
-    ''' <summary>Cuando se abra la proxima ventana modal, Accion la contesta.</summary>
-    Public Sub Responde(Accion As Action(Of Form))
+    ''' <summary>
+    ''' Cuando se abra la proxima ventana modal, Accion la contesta. Los dialogos de archivo y los
+    ''' demas se contestan por separado, para poder esperar uno tras otro.
+    ''' </summary>
+    Public Sub Responde(Accion As Action(Of Form), Optional Archivo As Boolean = False)
         Dim Reloj As New Timer With {.Interval = 200}
         AddHandler Reloj.Tick, Sub()
                                    For Each F As Form In New ArrayList(Application.OpenForms)
-                                       If F.Modal Then
+                                       If F.Modal AndAlso BotonArchivo(F) IsNot Nothing = Archivo Then
                                            Reloj.Stop()
                                            Accion(F)
                                        End If
@@ -61,13 +64,26 @@ Friend Module Ayuda
         Responde(Sub(F) F.DialogResult = Respuesta)
     End Sub
 
-    ''' <summary>Escribe la ruta en el dialogo de archivo abierto y pulsa Abrir o Guardar.</summary>
+    ''' <summary>El texto del proximo mensaje, que se contesta con Respuesta.</summary>
+    Public Function Mensaje(Respuesta As DialogResult) As Func(Of String)
+        Dim Texto As String = Nothing
+        Responde(Sub(F)
+                     Texto = Lee(F, "msgbox_text")
+                     F.DialogResult = Respuesta
+                 End Sub)
+        Return Function() Texto
+    End Function
+
+    Private Function BotonArchivo(F As Form) As Button
+        Return Todos(F).OfType(Of Button).FirstOrDefault(Function(C) C.Text = "Open" Or C.Text = "Save")
+    End Function
+
+    ''' <summary>Escribe la ruta en el dialogo de archivo y pulsa Abrir o Guardar.</summary>
     Public Sub RespondeArchivo(Ruta As String)
         Responde(Sub(F)
-                     Dim Cajas = Todos(F).Where(Function(C) C.GetType() Is GetType(ComboBox)).ToList()
-                     Cajas.Last().Text = Ruta
-                     CType(Todos(F).First(Function(C) TypeOf C Is Button AndAlso (C.Text.Contains("Open") Or C.Text.Contains("Save"))), Button).PerformClick()
-                 End Sub)
+                     Todos(F).Last(Function(C) C.GetType() Is GetType(ComboBox)).Text = Ruta
+                     BotonArchivo(F).PerformClick()
+                 End Sub, True)
     End Sub
 
     Private Function Todos(C As Control) As IEnumerable(Of Control)

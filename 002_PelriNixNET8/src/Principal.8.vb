@@ -171,6 +171,8 @@ Partial Public Class Principal
             End Using
         Catch ex As InvalidDataException
             Return Nothing
+        Catch ex As IOException
+            Return Nothing
         End Try
         Datos.Position = 0
         For i As Integer = 1 To 8
