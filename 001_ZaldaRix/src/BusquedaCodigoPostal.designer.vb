@@ -121,8 +121,8 @@ Partial Class BusquedaCodigoPostal
         '
         'Localidad
         '
-        Me.Localidad.DataSource = Me.Data1
-        Me.Localidad.DisplayMember = "T2.Localidad"
+        Me.Localidad.DataSource = Me.Data1.T2
+        Me.Localidad.DisplayMember = "Localidad"
         Me.Localidad.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.Localidad.FormattingEnabled = True
         Me.Localidad.Location = New System.Drawing.Point(24, 102)
@@ -130,7 +130,7 @@ Partial Class BusquedaCodigoPostal
         Me.Localidad.Name = "Localidad"
         Me.Localidad.Size = New System.Drawing.Size(511, 28)
         Me.Localidad.TabIndex = 1
-        Me.Localidad.ValueMember = "T2.Codigo"
+        Me.Localidad.ValueMember = "Codigo"
         '
         'Data1
         '
@@ -149,8 +149,8 @@ Partial Class BusquedaCodigoPostal
         '
         'Provincia
         '
-        Me.Provincia.DataSource = Me.Data1
-        Me.Provincia.DisplayMember = "T1.Provincia"
+        Me.Provincia.DataSource = Me.Data1.T1
+        Me.Provincia.DisplayMember = "Provincia"
         Me.Provincia.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.Provincia.FormattingEnabled = True
         Me.Provincia.Location = New System.Drawing.Point(24, 40)
@@ -158,7 +158,7 @@ Partial Class BusquedaCodigoPostal
         Me.Provincia.Name = "Provincia"
         Me.Provincia.Size = New System.Drawing.Size(511, 28)
         Me.Provincia.TabIndex = 0
-        Me.Provincia.ValueMember = "T1.Codigo"
+        Me.Provincia.ValueMember = "Codigo"
         '
         'SQLConnection1
         '

@@ -64,9 +64,9 @@ Friend Class BusquedaCodigoPostal
 
         'Cargar el combo.
 
-        Localidad.DataSource = Data1
-        Localidad.DisplayMember = "T2.Localidad"
-        Localidad.ValueMember = "T2.Codigo"
+        Localidad.DataSource = Data1.T2
+        Localidad.DisplayMember = "Localidad"
+        Localidad.ValueMember = "Codigo"
 
         Saltar = False
 
