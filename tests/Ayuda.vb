@@ -49,7 +49,9 @@ Friend Module Ayuda
     ''' </summary>
     Public Sub Responde(Accion As Action(Of Form), Optional Archivo As Boolean = False)
         Dim Reloj As New Timer With {.Interval = 200}
+        Dim Limite As Date = Now.AddSeconds(10)
         AddHandler Reloj.Tick, Sub()
+                                   If Now > Limite Then Reloj.Stop()
                                    For Each F As Form In New ArrayList(Application.OpenForms)
                                        If F.Modal AndAlso BotonArchivo(F) IsNot Nothing = Archivo Then
                                            Reloj.Stop()

@@ -15,7 +15,7 @@ End Module
 Public Class Ejemplo
     Inherits Form
 
-    Friend WithEvents Numero As New K2TextBox With {._1__Numerico = True, ._3__Decimales = 2}
+    Friend WithEvents Numero As New K2TextBox With {._0__TipoDatos = K2TextBox.TiposDatos._2_Decimal}
     Friend WithEvents Fecha As New K2Fecha
     Friend WithEvents Hora As New K2Hora
     Friend WithEvents NIF As New K2NIF

@@ -386,10 +386,13 @@ Public Class K2Color
 
         ' This stays True while the bars follow the mouse, so CalculaBarras returns early instead
         ' of recomputing XS and YS from them.
-        BloqueaCalculoBarras = True
-        BarraBrillo.Value = YY - 18 - YS
-        BarraColor.Value = XS
-        BloqueaCalculoBarras = False
+        ' Hidden bars keep their default range, so they follow the click only while shown.
+        If BarrasVisibles Then
+            BloqueaCalculoBarras = True
+            BarraBrillo.Value = YY - 18 - YS
+            BarraColor.Value = XS
+            BloqueaCalculoBarras = False
+        End If
 
         CreaImangen()
         RaiseEvent CambioColor(ColorSeleccionado)

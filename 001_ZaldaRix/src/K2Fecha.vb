@@ -255,7 +255,7 @@ Public Class K2Fecha '.NET8
             Calendario.Visible = False
         End If
         If e.KeyCode = Keys.Enter Then
-            T.Text = Calendario.SelectionStart.ToString
+            T.Text = Format(Calendario.SelectionStart.Date, "dd/MM/yyyy")
             Calendario.Visible = False
         End If
         T.Focus()
@@ -413,9 +413,8 @@ Public Class K2Fecha '.NET8
                     Dia = Val(Mid(T.Text, 1, 2))
                     Mes = Val(Mid(T.Text, 3, 2))
                     Año = Val(Mid(T.Text, 5, 2))
-                    ' Two-digit years pivot at 20: "050321" becomes 1921 and "050320" becomes
-                    ' 2020.
-                    If Año > 20 Then
+                    ' Two-digit years up to this year's two digits are 20xx and the rest 19xx.
+                    If Año > Now.Year Mod 100 Then
                         Año = Año + 1900
                     Else
                         Año = Año + 2000
@@ -442,7 +441,7 @@ Public Class K2Fecha '.NET8
         If S2 <> 0 Then
             Año = Val(Mid(T.Text, S2 + 1, Len(T.Text) - S2))
             If Año < 100 Then
-                If Año > 20 Then
+                If Año > Now.Year Mod 100 Then
                     Año = Año + 1900
                 Else
                     Año = Año + 2000

@@ -47,7 +47,7 @@ Public Class K2NIF
 
     End Sub
 
-    Private Sub T_LostFocus(sender As Object, e As EventArgs)
+    Private Sub T_LostFocus(sender As Object, e As EventArgs) Handles T.LostFocus
         RaiseEvent LostFocus(sender, e)
     End Sub
 
