@@ -3,16 +3,18 @@ Imports PelriNix.NET8
 Public Class PrincipalCodigoTests
 
     ''' <summary>Genera el codigo con las opciones dadas y devuelve sus lineas DB.</summary>
-    Private Shared Function Genera(P As Principal, Controlador As String, Formato As String) As String()
+    Private Shared Function Genera(P As Principal, Controlador As String, Formato As String, Optional Pines As String = "PinesAbajo") As String()
         Dim Opciones As Form = Lee(P, "OpcionesCodigo")
         CType(Lee(P, "BGenerarCodigo"), Button).PerformClick()
         CType(Lee(Opciones, Controlador), RadioButton).Checked = True
         CType(Lee(Opciones, "LCD8x8"), RadioButton).Checked = True
         CType(Lee(Opciones, Formato), RadioButton).Checked = True
-        CType(Lee(Opciones, "PinesAbajo"), RadioButton).Checked = True
+        CType(Lee(Opciones, Pines), RadioButton).Checked = True
+        CType(Lee(Opciones, "TextBox1"), TextBox).Text = "Imagen:"
         Dim Aviso = Mensaje(DialogResult.OK)
         CType(Lee(Opciones, "Button1"), Button).PerformClick()
         Assert.Contains("Codigo Generado", Aviso())
+        Assert.StartsWith("Imagen:" & vbCrLf, Clipboard.GetText())
         Return Clipboard.GetText().Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries).Where(Function(L) L.StartsWith("DB ")).ToArray()
     End Function
 
@@ -37,6 +39,10 @@ Public Class PrincipalCodigoTests
             Assert.Equal(16, Lineas.Length)
             Assert.Equal(128, Lineas(15).Split(","c).Length)
             Assert.Equal("DB 0xFF", Lineas(15).Split(","c)(0))
+            ' Con el conector arriba la imagen se gira: la mitad encendida pasa a la derecha.
+            Lineas = Genera(P, "ControladorKS0108", "MHexadecimal", "PinesArriba")
+            Assert.Equal("DB 0x0", Lineas(15).Split(","c)(0))
+            Assert.Equal("0xFF", Lineas(15).Split(","c)(127))
         End Using
     End Sub
 
