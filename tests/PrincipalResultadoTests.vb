@@ -31,6 +31,28 @@ Public Class PrincipalResultadoTests
     End Sub
 
     <Fact>
+    Public Sub ElUmbralDeBordeMarcaLosCambiosYLineOneLosAdelgaza()
+        Using P As Principal = PrincipalConImagen()
+            ' Muy ampliada y suavizada, la frontera entre negro y blanco es una rampa.
+            CType(Lee(P, "SuavizarPixelado"), CheckBox).Checked = True
+            Desliza(Lee(P, "BAmpliacion"), 350)
+            Dim Columnas = Function()
+                               Dim N As Integer
+                               For X As Integer = 0 To 478 Step 2
+                                   If Pixel(P, X, 128) Then N += 1
+                               Next
+                               Return N
+                           End Function
+            Assert.Equal(0, Columnas())
+            Desliza(Lee(P, "BUmbralBorde"), 95)
+            Dim Gruesa As Integer = Columnas()
+            Assert.InRange(Gruesa, 2, 60)
+            CType(Lee(P, "LineOne"), CheckBox).Checked = True
+            Assert.InRange(Columnas(), 1, Gruesa - 1)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LaBandaDeUmbralAclaraLaSeleccionDeFormaOrdenada()
         Using P As Principal = PrincipalConImagen()
             ' El gris de 128 en medio de una banda de 100 a 150 se enciende en parte.

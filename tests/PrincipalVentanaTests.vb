@@ -43,6 +43,20 @@ Public Class PrincipalVentanaTests
     End Sub
 
     <Fact>
+    Public Sub AlRepintarseVuelvenLosMarcosYElResultado()
+        Using P As Principal = PrincipalConImagen()
+            Desliza(Lee(P, "BUmbralNivelGrises"), 60)
+            Dim Cuadro2 As Rectangle = Lee(P, "Cuadro2")
+            Using Ventana As New Bitmap(P.ClientSize.Width, P.ClientSize.Height)
+                Llama(P, "OnPaint", New PaintEventArgs(Graphics.FromImage(Ventana), P.ClientRectangle))
+                Assert.Equal(Color.Gold.ToArgb(), Ventana.GetPixel(Cuadro2.Left - 1, 200).ToArgb())
+                Assert.Equal(Color.Black.ToArgb(), Ventana.GetPixel(Cuadro2.Left + 100, Cuadro2.Top + 100).ToArgb())
+                Assert.Equal(Color.White.ToArgb(), Ventana.GetPixel(Cuadro2.Left + 380, Cuadro2.Top + 100).ToArgb())
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LasFlechasMuevenLaMascaraHaciaDondeDicen()
         Using P As Principal = PrincipalConImagen()
             PrincipalResultadoTests.PintaMascara(P, 100, 100)

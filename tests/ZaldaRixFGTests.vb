@@ -40,6 +40,11 @@ Public Class ZaldaRixFGTests
             Assert.True(Verde.Visible)
             N.Text = "B-12.345.67"
             Assert.True(Rojo.Visible)
+            ' Al dejar la caja interior el control avisa con su propio LostFocus.
+            Dim Dejado As Boolean
+            AddHandler N.LostFocus, Sub() Dejado = True
+            Llama(N.Controls.Find("T", True)(0), "OnLostFocus", EventArgs.Empty)
+            Assert.True(Dejado)
         End Using
     End Sub
 
