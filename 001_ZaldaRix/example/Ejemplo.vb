@@ -68,8 +68,9 @@ Public Class Ejemplo
         Informa("K2Fecha: " & Fecha.Text)
     End Sub
 
+    ' K2Hora avisa tambien mientras se teclea, y leer Valor normaliza el texto: aqui solo se lee Text.
     Private Sub Hora_CambioFinalizado() Handles Hora.CambioFinalizado
-        Informa("K2Hora: " & Hora.Text & " (" & Hora.Valor & ")")
+        Informa("K2Hora: " & Hora.Text)
     End Sub
 
     Private Sub NIF_CambioFinalizado() Handles NIF.CambioFinalizado
