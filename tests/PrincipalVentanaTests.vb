@@ -70,10 +70,17 @@ Public Class PrincipalVentanaTests
                 Assert.Equal(Antes.X + Paso.Item2, Despues.X, 3)
                 Assert.Equal(Antes.Y + Paso.Item3, Despues.Y, 3)
             Next
-            ' Deshacer con Ctrl+Z vuelve al paso anterior.
-            Dim Ultimo As PointF = Centro(CType(Lee(P, "Mascara"), Mascara())(1))
-            Llama(P, "OnKeyPress", New KeyPressEventArgs(ChrW(26)))
-            Assert.Equal(Ultimo.X + 1, Centro(CType(Lee(P, "Mascara"), Mascara())(1)).X, 3)
+            ' Deshacer con Ctrl+Z vuelve paso a paso, tambien con la pila de 20 llena.
+            Dim Boton2 As Button = Lee(P, "BDerecha")
+            For I As Integer = 1 To 25
+                Raton(Boton2, "MouseDown", 1, 1)
+                Raton(Boton2, "MouseUp", 1, 1)
+            Next
+            For I As Integer = 1 To 3
+                Dim Ultimo As PointF = Centro(CType(Lee(P, "Mascara"), Mascara())(1))
+                Llama(P, "OnKeyPress", New KeyPressEventArgs(ChrW(26)))
+                Assert.Equal(Ultimo.X - 1, Centro(CType(Lee(P, "Mascara"), Mascara())(1)).X, 3)
+            Next
         End Using
     End Sub
 
