@@ -42,6 +42,17 @@ Public Class K2CodigoPostalTests
     End Sub
 
     <Fact>
+    Public Sub UnCodigoMenorQueTodosVaciaProvinciaYLocalidad()
+        Using F As New Form, C As New K2CodigoPostal
+            F.Controls.Add(C)
+            F.Show()
+            Teclea(C, "05001")
+            Assert.Equal("", C.ProvinciaText)
+            Assert.Equal("", C.LocalidadText)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LaBusquedaEncuentraLaCalleYRellenaElControl()
         Using F As New Form, C As New K2CodigoPostal
             F.Controls.Add(C)

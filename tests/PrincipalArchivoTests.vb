@@ -124,4 +124,16 @@ Public Class PrincipalArchivoTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub UnClicSinImagenNoPideGuardarAlImportar()
+        Using P As Principal = NuevaPrincipal()
+            Raton(P, "MouseDown", 200, 200)
+            Raton(P, "MouseUp", 200, 200)
+            Assert.False(Lee(P, "CambiosEnProyecto"))
+            RespondeArchivo(ImagenPrueba())
+            CType(Lee(P, "BCargar"), Button).PerformClick()
+            Assert.False(Lee(P, "Bloquea"))
+        End Using
+    End Sub
+
 End Class

@@ -26,6 +26,11 @@ Public Class ZaldaRixModulosTests
     End Sub
 
     <Fact>
+    Public Sub QuitaAcentosQuitaCadaVocalAcentuada()
+        Assert.Equal("Cadiz y Malaga, eeiioouu", FT.QuitaAcentos("Cádiz y Málaga, éeíióoúu"))
+    End Sub
+
+    <Fact>
     Public Sub FuncionesSQLEscribenLiterales()
         Assert.Equal("'O''Brien'", Funcines_SQL.SQLText("O'Brien"))
         Assert.Equal("''", Funcines_SQL.SQLText(""))

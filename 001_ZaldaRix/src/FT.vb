@@ -20,15 +20,11 @@ Public Module FT
 	End Enum
 
 	Public Function QuitaAcentos(T As String) As String
-		Dim Indice As Integer
-
-		' InStr finds only the first match, so each lower-case accented vowel is replaced once per
-		' call.
-		Indice = InStr(T, "á") : If Indice <> 0 Then T = Mid(T, 1, Indice - 1) & "a" & Mid(T, Indice + 1)
-		Indice = InStr(T, "é") : If Indice <> 0 Then T = Mid(T, 1, Indice - 1) & "e" & Mid(T, Indice + 1)
-		Indice = InStr(T, "í") : If Indice <> 0 Then T = Mid(T, 1, Indice - 1) & "i" & Mid(T, Indice + 1)
-		Indice = InStr(T, "ó") : If Indice <> 0 Then T = Mid(T, 1, Indice - 1) & "o" & Mid(T, Indice + 1)
-		Indice = InStr(T, "ú") : If Indice <> 0 Then T = Mid(T, 1, Indice - 1) & "u" & Mid(T, Indice + 1)
+		T = Replace(T, "á", "a")
+		T = Replace(T, "é", "e")
+		T = Replace(T, "í", "i")
+		T = Replace(T, "ó", "o")
+		T = Replace(T, "ú", "u")
 
 		Return T
 	End Function

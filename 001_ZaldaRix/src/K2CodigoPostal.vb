@@ -264,7 +264,7 @@ Public Class K2CodigoPostal
 
                 Readers1 = SQLCommand1.ExecuteReader
                 Readers1.Read()
-                If Readers1("Code") = 0 Then
+                If IsDBNull(Readers1("Code")) OrElse Readers1("Code") = 0 Then
                     TProvincia.Text = ""
                     TLocalidad.Text = ""
                     Readers1.Close()

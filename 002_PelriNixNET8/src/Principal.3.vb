@@ -108,7 +108,7 @@ Partial Public Class Principal
                 AgregaMascara(e.Location)
                 PresentaMascara(False)
             End If
-            If MascarasActivas = False And CogerMuestraMascara = False Then Mover = True
+            If MascarasActivas = False And CogerMuestraMascara = False And Bloquea = False Then Mover = True
             If CogerMuestraMascara = True Then
                 ' The sample sensitivity is inverted as well, so a higher slider value passes a
                 ' smaller tolerance.
