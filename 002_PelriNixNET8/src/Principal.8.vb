@@ -118,7 +118,7 @@ Partial Public Class Principal
         If T.Negrita Then Estilo = Estilo Or FontStyle.Bold
         If T.Cursiva Then Estilo = Estilo Or FontStyle.Italic
         Dim Nombre As String = T.Fuente
-        If Nombre Is Nothing Then Nombre = "Microsoft Sans Serif"
+        If Nombre = "" Then Nombre = "Microsoft Sans Serif"
         Dim Fuente As New Font(Nombre, T.Tamaño, Estilo)
         G.Clear(Color.White)
         G.TextRenderingHint = Drawing.Text.TextRenderingHint.SingleBitPerPixelGridFit
