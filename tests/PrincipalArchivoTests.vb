@@ -34,10 +34,7 @@ Public Class PrincipalArchivoTests
             PrincipalResultadoTests.PintaMascara(P, 300, 100)
             CType(Lee(P, "RellenoMascara"), ComboBox).SelectedIndex = 5
             Desliza(Lee(P, "BBrillo"), 20)
-            Dim Cuadro2 As Rectangle = Lee(P, "Cuadro2")
-            Raton(P, "MouseMove", Cuadro2.X + 300, Cuadro2.Y + 200)
-            Raton(P, "MouseUp", Cuadro2.X + 300, Cuadro2.Y + 200)
-            CType(Lee(Lee(P, "FormatoTexto"), "T1"), TextBox).Text = "Año"
+            PrincipalTextosTests.NuevoTexto(P, 300, 200, "Año")
             Ruta = Guarda(P)
             Assert.False(Lee(P, "CambiosEnProyecto"))
             Controles = CType(Lee(P, "ControlesMascara"), Short(,)).Clone()

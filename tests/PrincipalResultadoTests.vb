@@ -100,37 +100,6 @@ Public Class PrincipalResultadoTests
     End Sub
 
     <Fact>
-    Public Sub UnTextoEntraEnElResultadoYSeSeleccionaConElRaton()
-        Using P As Principal = PrincipalConImagen()
-            Dim Cuadro2 As Rectangle = Lee(P, "Cuadro2")
-            Raton(P, "MouseMove", Cuadro2.X + 40, Cuadro2.Y + 40)
-            Raton(P, "MouseUp", Cuadro2.X + 40, Cuadro2.Y + 40)
-            Dim Editor As Form = Lee(P, "FormatoTexto")
-            CType(Lee(Editor, "T1"), TextBox).Text = "HOLA"
-            Dim Encendido As Point = Point.Empty
-            For Y As Integer = 40 To 80 Step 2
-                For X As Integer = 40 To 120 Step 2
-                    If Pixel(P, X, Y) Then Encendido = New Point(X, Y)
-                Next
-            Next
-            Assert.NotEqual(Point.Empty, Encendido)
-            Dim MascaraTexto As Mascara = CType(Lee(P, "MascaraTextos"), Mascara())(1)
-            Dim Tocado As Point = Point.Empty
-            For Y As Integer = 40 To 80
-                For X As Integer = 40 To 120
-                    If MascaraTexto.Pixel(X, Y) Then Tocado = New Point(X, Y)
-                Next
-            Next
-            Raton(P, "MouseMove", Cuadro2.X + Tocado.X, Cuadro2.Y + Tocado.Y)
-            Assert.True(Lee(P, "EditarTexto"))
-            ' Un texto vaciado se borra al cerrar el editor.
-            CType(Lee(Editor, "T1"), TextBox).Text = ""
-            CType(Lee(Editor, "Button1"), Button).PerformClick()
-            Assert.Equal(0, CInt(Lee(P, "TotalTextos")))
-        End Using
-    End Sub
-
-    <Fact>
     Public Sub ElResultadoEditadoAManoSobreviveHastaDesbloquear()
         Using P As Principal = PrincipalConImagen()
             CType(Lee(P, "BEditarResultado"), Button).PerformClick()

@@ -13,6 +13,16 @@ Public Class PrincipalTextosTests
         Return N
     End Function
 
+    ''' <summary>Un texto nuevo con un clic en el resultado; devuelve su editor.</summary>
+    Friend Shared Function NuevoTexto(P As Principal, X As Integer, Y As Integer, Contenido As String) As Form
+        Dim Cuadro2 As Rectangle = Lee(P, "Cuadro2")
+        Raton(P, "MouseMove", Cuadro2.X + X, Cuadro2.Y + Y)
+        Raton(P, "MouseUp", Cuadro2.X + X, Cuadro2.Y + Y)
+        Dim Editor As Form = Lee(P, "FormatoTexto")
+        CType(Lee(Editor, "T1"), TextBox).Text = Contenido
+        Return Editor
+    End Function
+
     Private Shared Function Texto(P As Principal) As Object
         Return CType(Lee(P, "Textos"), Array).GetValue(1)
     End Function
@@ -21,10 +31,7 @@ Public Class PrincipalTextosTests
     Public Sub ElEditorDaFormatoYElTextoSeArrastraYSeVuelveAEditar()
         Using P As Principal = PrincipalConImagen()
             Dim Cuadro2 As Rectangle = Lee(P, "Cuadro2")
-            Raton(P, "MouseMove", Cuadro2.X + 300, Cuadro2.Y + 40)
-            Raton(P, "MouseUp", Cuadro2.X + 300, Cuadro2.Y + 40)
-            Dim Editor As Form = Lee(P, "FormatoTexto")
-            CType(Lee(Editor, "T1"), TextBox).Text = "HOLA"
+            Dim Editor As Form = NuevoTexto(P, 300, 40, "HOLA")
             Dim Normal As Integer = Encendidos(P, 300, 40, 470, 120)
             Assert.True(Normal > 0)
 
@@ -55,6 +62,7 @@ Public Class PrincipalTextosTests
                 Next
             Next
             Raton(P, "MouseMove", Cuadro2.X + Punto.X, Cuadro2.Y + Punto.Y)
+            Assert.True(Lee(P, "EditarTexto"))
             Raton(P, "MouseDown", Cuadro2.X + Punto.X, Cuadro2.Y + Punto.Y)
             Raton(P, "MouseMove", Cuadro2.X + Punto.X - 200, Cuadro2.Y + Punto.Y + 100)
             Raton(P, "MouseUp", Cuadro2.X + Punto.X - 200, Cuadro2.Y + Punto.Y + 100)
@@ -67,6 +75,11 @@ Public Class PrincipalTextosTests
             Assert.True(Editor.Visible)
             Assert.Equal("HOLA", CType(Lee(Editor, "T1"), TextBox).Text)
             Assert.True(CType(Lee(Editor, "CNegrita"), CheckBox).Checked)
+
+            ' Un texto vaciado se borra al cerrar el editor.
+            CType(Lee(Editor, "T1"), TextBox).Text = ""
+            CType(Lee(Editor, "Button1"), Button).PerformClick()
+            Assert.Equal(0, CInt(Lee(P, "TotalTextos")))
         End Using
     End Sub
 
