@@ -38,14 +38,8 @@ Public Class K2CodigoPostalTests
             Teclea(C, "28015")
             Assert.Contains("no ser válido", Aviso())
             Assert.Equal("Madrid", C.LocalidadText)
-        End Using
-    End Sub
 
-    <Fact>
-    Public Sub UnCodigoMenorQueTodosVaciaProvinciaYLocalidad()
-        Using F As New Form, C As New K2CodigoPostal
-            F.Controls.Add(C)
-            F.Show()
+            ' Un codigo menor que todos deja provincia y localidad vacias.
             Teclea(C, "05001")
             Assert.Equal("", C.ProvinciaText)
             Assert.Equal("", C.LocalidadText)
