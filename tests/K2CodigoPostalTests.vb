@@ -68,6 +68,15 @@ Public Class K2CodigoPostalTests
             Assert.Equal("28.013", C.CodigoPostalText)
             Assert.Equal("MADRID", C.ProvinciaText)
             Assert.Equal("Madrid", C.LocalidadText)
+
+            ' Una localidad con el mismo nombre en otra provincia: solo cuentan sus calles.
+            CType(Lee(C, "Button2"), Button).PerformClick()
+            Provincia.SelectedIndex = 2
+            Localidad.SelectedIndex = 2
+            Assert.Equal("El Pinar", Localidad.Text)
+            CType(Lee(Busqueda, "Calle"), TextBox).Text = "Mayor"
+            CType(Lee(Busqueda, "Button3"), Button).PerformClick()
+            Assert.Equal({"41.749 - Calle Mayor"}, Lista.Items.Cast(Of String).ToArray())
         End Using
     End Sub
 

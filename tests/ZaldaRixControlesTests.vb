@@ -38,6 +38,11 @@ Public Class ZaldaRixControlesTests
             Llama(Fecha, "OnLeave", EventArgs.Empty)
             Assert.Equal("05/03/2024", Fecha.Text)
             Assert.Equal(New Date(2024, 3, 5), CDate(Fecha.Valor))
+            Caja.Text = "50324"
+            Llama(Fecha, "OnLeave", EventArgs.Empty)
+            Assert.Equal("05/03/2024", Fecha.Text)
+            Fecha.SQL = "'"
+            Assert.Equal("", Caja.Text)
 
             Dim Calendario As MonthCalendar = Lee(Fecha, "Calendario")
             CType(Lee(Fecha, "Button1"), Button).PerformClick()
@@ -58,6 +63,16 @@ Public Class ZaldaRixControlesTests
             Assert.Equal(143000.0, Hora.Valor)
             Hora.Text = "9:5:7"
             Assert.Equal("09:05:07", Hora.Text)
+            Hora.Valor = New Date(2024, 3, 25, 14, 30, 0)
+            Assert.Equal("14:30:00", Hora.Text)
+            ' En una cultura que pone el mes delante del dia.
+            Dim Cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Try
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+                Assert.Equal(New Date(2024, 3, 25, 14, 30, 0), Hora.ValorFecha(New Date(2024, 3, 25)))
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = Cultura
+            End Try
         End Using
     End Sub
 
@@ -89,6 +104,19 @@ Public Class ZaldaRixControlesTests
             Assert.Equal(1, Avisos)
             Assert.Equal(DeColor.ToColor, Color1._SelectColor)
             Assert.True(DeColor.G > 200 And DeColor.R < 100, DeColor.R & "," & DeColor.G & "," & DeColor.B)
+            ' Un color dado en codigo lleva la cruz hasta el, con las barras ocultas.
+            Raton(Color1, "MouseDown", 60, 90)
+            Raton(Color1, "MouseUp", 60, 90)
+            Dim Elegido As Color = Color1._SelectColor
+            Raton(Color1, "MouseDown", 171, 9)
+            Raton(Color1, "MouseUp", 171, 9)
+            Avisos = 0
+            Color1._SelectColor = Elegido
+            Assert.Equal(1, Avisos)
+            Assert.Equal(Elegido, Color1._SelectColor)
+            ' El centro exacto de la rueda.
+            Raton(Croma, "MouseDown", 89, 89)
+            Raton(Croma, "MouseUp", 89, 89)
         End Using
     End Sub
 

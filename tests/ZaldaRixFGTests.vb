@@ -45,6 +45,11 @@ Public Class ZaldaRixFGTests
             AddHandler N.LostFocus, Sub() Dejado = True
             Llama(N.Controls.Find("T", True)(0), "OnLostFocus", EventArgs.Empty)
             Assert.True(Dejado)
+            ' El literal SQL dobla la comilla tecleada y el setter la recupera.
+            N.TextDataBindings = "O'B"
+            Assert.Equal("'O''B'", N.SQL)
+            N.SQL = N.SQL
+            Assert.Equal("O'B", N.TextDataBindings)
         End Using
     End Sub
 

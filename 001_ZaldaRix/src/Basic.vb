@@ -53,6 +53,8 @@ Public Module Basic
             Loop
 
             PosExt = PosAnt
+            ' A name without a dot has no extension and is returned whole.
+            If PosExt = PosNom Then PosExt = Len(Ruta) + 1
 
             '-- Devolvemos el nombre del archivo sin su extension --'
 
@@ -109,6 +111,8 @@ Public Module Basic
 
             '-- Devolvemos la extension del archivo --'
 
+            ' With no dot, or with the last dot in a folder name, the file has no extension.
+            If PosAnt = 1 Or InStr(PosAnt, Ruta, "\") <> 0 Then Return ""
             Return Mid(Ruta, PosAnt)
 
         End Function

@@ -21,8 +21,9 @@ Friend Class BusquedaCodigoPostal
     'AL CERRARSE EL FORMULARIO TENGO QUE CONSIDERAR QUE CANCELO LA SELECCION
 
     Private Sub BusquedaCodigoPostal_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Closing is always cancelled, and the caller reacts to Cancelar.
-        e.Cancel = True
+        ' A close by the user is cancelled, and the caller reacts to Cancelar. Closes from the
+        ' application or the system go ahead.
+        If e.CloseReason = CloseReason.UserClosing Then e.Cancel = True
         RaiseEvent Cancelar()
     End Sub
 
@@ -139,9 +140,11 @@ Friend Class BusquedaCodigoPostal
 
         DR.Close()
 
+        ' The same name can exist in other provinces, so only the chosen province counts.
         SQLCommand1.CommandText = "Select Min(Numero) as Minimo, Max(Numero) as Maximo " &
-            "From T1 Where Localidad = ?"
+            "From T1 Where Localidad = ? and Provincia = ?"
         SQLCommand1.Parameters.AddWithValue("@Localidad", Localidad)
+        SQLCommand1.Parameters.AddWithValue("@Provincia", Provincia.Text)
         DR = SQLCommand1.ExecuteReader
         DR.Read()
 
@@ -203,11 +206,11 @@ Friend Class BusquedaCodigoPostal
 
     Private Sub Lista_KeyUp(sender As Object, e As KeyEventArgs) Handles Lista.KeyUp
         If e.KeyCode <> Keys.Enter Then Exit Sub
-        RaiseEvent Seleccionado()
+        Button1_Click(sender, e)
     End Sub
 
     Private Sub Lista_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Lista.SelectedIndexChanged
-        Button1.Enabled = True
+        Button1.Enabled = Lista.SelectedIndex <> -1
     End Sub
 
 End Class

@@ -486,15 +486,18 @@ Public Class Digito
                 Next
             End If
 
+            If ImagenDigito(i) IsNot Nothing Then ImagenDigito(i).Dispose()
             ImagenDigito(i) = Dibujo.ToImage()
         Next
     End Sub
 
     ''' <summary>
-    ''' The images are drawn at the exact control size, so every resize rebuilds all twelve.
+    ''' The images are drawn at the exact control size, so every resize rebuilds all twelve and
+    ''' repaints.
     ''' </summary>
     Private Sub Digito_Resize(sender As Object, e As System.EventArgs) Handles MyBase.Resize
         Call CreaDigitos()
+        Me.Refresh()
     End Sub
 
 End Class

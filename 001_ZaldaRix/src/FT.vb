@@ -1,9 +1,9 @@
 Public Module FT
 	''' <summary>
-	''' The order must match ESeparadoresTexto, whose values index this table. Cualquiera has no
-	''' entry here.
+	''' The order must match ESeparadoresTexto, whose values index this table. Cualquiera's entry
+	''' is the space that AbreviaTexto puts between words; the searches stop at index 6.
 	''' </summary>
-	Private ReadOnly ESeparador() As String = {" ", ".", "-", "_", "/", "\", ":"}
+	Private ReadOnly ESeparador() As String = {" ", ".", "-", "_", "/", "\", ":", " "}
 	Private ReadOnly EPalabrasInrrelevantesFotos() As String = {"foto", "fotos", "imagen", "imagenes", "photo", "photos", "image", "images", "picture", "pictures"}
 	Private ReadOnly EVocales() As String = {"a", "e", "i", "o", "u", "á", "é", "í", "ó", "ú"}
 
@@ -68,8 +68,8 @@ Public Module FT
 			If Indice = 0 Then Exit Do
 
 			' Upper-cases the letter before and the letter after the apostrophe, so "l'hospitalet"
-			' gives "L'Hospitalet".
-			T = Mid(T, 1, Indice - 2) & UCase(Mid(T, Indice - 1, 2)) & UCase(Mid(T, Indice + 1, 1)) & Mid(T, Indice + 2)
+			' gives "L'Hospitalet". A leading apostrophe has no letter before it and is left alone.
+			If Indice > 1 Then T = Mid(T, 1, Indice - 2) & UCase(Mid(T, Indice - 1, 2)) & UCase(Mid(T, Indice + 1, 1)) & Mid(T, Indice + 2)
 
 			Indice = Indice + 1
 		Loop
@@ -253,11 +253,12 @@ Public Module FT
 		LetrasOrigen = Texto.Length
 		' Compruebo valores
 		For I = 1 To Palabras
-			' Dates are looked for by spaces, whatever the separator. Any date switches to the -1
-			' or -2 cases, which keep 3 letters per word.
+			' Dates are looked for by spaces, whatever the separator. A date among two or more
+			' words switches to the -1 or -2 cases, which keep 3 letters per word; a lone word
+			' stays in case 1.
 			If IsDate(ExtraePalabra(Texto, I, ESeparadoresTexto.Espacio)) Then
 				If Palabras = 2 Then Palabras = -1 : Exit For
-				Palabras = -2
+				If Palabras > 2 Then Palabras = -2
 				Exit For
 			End If
 		Next

@@ -64,7 +64,7 @@ Public Class K2CodigoPostal
             Return TCodigo.Text
         End Get
         Set(ByVal value As String)
-            AntesDeCambioCodigo = value
+            AntesDeCambioCodigo = TCodigo.Text
 
             TCodigo.Text = value
             If TCodigo.Text <> AntesDeCambioCodigo Then
@@ -78,7 +78,7 @@ Public Class K2CodigoPostal
             Return TProvincia.Text
         End Get
         Set(ByVal value As String)
-            AntesDeCambioProvincia = value
+            AntesDeCambioProvincia = TProvincia.Text
 
             TProvincia.Text = value
             If TProvincia.Text <> AntesDeCambioProvincia Then
@@ -193,7 +193,7 @@ Public Class K2CodigoPostal
             Return TProvincia.Text
         End Get
         Set(ByVal value As String)
-            AntesDeCambioProvincia = value
+            AntesDeCambioProvincia = TProvincia.Text
             TProvincia.Text = value
             If TProvincia.Text <> AntesDeCambioProvincia And BloqueaEvento = False Then
                 AntesDeCambioProvincia = TProvincia.Text

@@ -160,9 +160,9 @@ Public Class K2Color
 
             If Salir = True Then
 
-                ' TrackBar.Value throws outside Minimum to Maximum, and the bars only get their
-                ' real Maximum in PresentaBarras. Past it nothing moves and CambioColor is not
-                ' raised.
+                ' TrackBar.Value throws outside Minimum to Maximum. Load, Resize and PresentaBarras
+                ' give the bars the gradient's range, so past it nothing moves and CambioColor is
+                ' not raised.
                 If YY - Py - 9 > BarraBrillo.Maximum Or Px - 9 > BarraColor.Maximum Then
                     Exit Property
                 End If
@@ -193,11 +193,11 @@ Public Class K2Color
 
         BarraBrillo.Orientation = Orientation.Vertical
         BarraBrillo.Minimum = 0
-
+        BarraBrillo.Maximum = YY - 18
         BarraBrillo.TickStyle = TickStyle.Both
         BarraColor.Orientation = Orientation.Vertical
         BarraColor.Minimum = 0
-
+        BarraColor.Maximum = XX - 18
         BarraColor.TickStyle = TickStyle.Both
     End Sub
 
@@ -337,11 +337,15 @@ Public Class K2Color
 
         ' The bitmap is drawn at once so the cross follows the mouse; Paint redraws the same
         ' bitmap.
-        CreateGraphics.DrawImage(Imagen.ToImage, 0, 0)
+        Using Pantalla As Graphics = CreateGraphics(), Dibujo As Image = Imagen.ToImage
+            Pantalla.DrawImage(Dibujo, 0, 0)
+        End Using
     End Sub
 
     Private Sub K2Color_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        e.Graphics.DrawImage(Imagen.ToImage, 0, 0)
+        Using Dibujo As Image = Imagen.ToImage
+            e.Graphics.DrawImage(Dibujo, 0, 0)
+        End Using
     End Sub
 
 
@@ -349,6 +353,8 @@ Public Class K2Color
         Imagen = Nothing
         XX = Me.Width
         YY = Me.Height
+        BarraBrillo.Maximum = YY - 18
+        BarraColor.Maximum = XX - 18
         ' Resize puts the cross back at the top-right corner, pure Croma, without raising
         ' CambioColor.
         XS = XX - 18
@@ -386,13 +392,10 @@ Public Class K2Color
 
         ' This stays True while the bars follow the mouse, so CalculaBarras returns early instead
         ' of recomputing XS and YS from them.
-        ' Hidden bars keep their default range, so they follow the click only while shown.
-        If BarrasVisibles Then
-            BloqueaCalculoBarras = True
-            BarraBrillo.Value = YY - 18 - YS
-            BarraColor.Value = XS
-            BloqueaCalculoBarras = False
-        End If
+        BloqueaCalculoBarras = True
+        BarraBrillo.Value = YY - 18 - YS
+        BarraColor.Value = XS
+        BloqueaCalculoBarras = False
 
         CreaImangen()
         RaiseEvent CambioColor(ColorSeleccionado)
@@ -437,13 +440,12 @@ Public Class K2Color
             BarraColor.Left = Me.Left + Me.Width + 60
             BarraColor.Top = Me.Top - 9
 
-            ' Each call resets both bars to their maximum, which matches the cross position set by
-            ' Load and Resize.
+            ' Each call sets both bars from the cross position, the inverse of CalculaBarras.
             BarraBrillo.Maximum = YY - 18
-            BarraBrillo.Value = YY - 18
+            BarraBrillo.Value = YY - 18 - YS
 
             BarraColor.Maximum = XX - 18
-            BarraColor.Value = XX - 18
+            BarraColor.Value = XS
 
         End If
         If BarrasVisibles = False Then

@@ -150,8 +150,8 @@ Public Class K2Croma
         Dim X As Integer = RatonX - Centro.X
         Dim Y As Integer = RatonY - Centro.Y
         ' Division with / is done in Double. Screen Y grows downwards, so the angle grows
-        ' clockwise, the same way the ring is drawn.
-        Angulo = Math.Atan(Y / X)
+        ' clockwise, the same way the ring is drawn. The centre itself has no angle and takes 0.
+        If X = 0 And Y = 0 Then Angulo = 0 Else Angulo = Math.Atan(Y / X)
         ' These three corrections move Atan's (-pi/2, pi/2) result into [0, 2pi), so the index
         ' stays within 0 to 1531.
         If X < 0 And Y >= 0 Then Angulo += 3.1416
@@ -222,7 +222,9 @@ Public Class K2Croma
         RaiseEvent CambioColor(ColorSeleccionado)
     End Sub
     Private Sub K2Croma_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        e.Graphics.DrawImage(Imagen.ToImage(), 0, 0)
+        Using Dibujo As Image = Imagen.ToImage()
+            e.Graphics.DrawImage(Dibujo, 0, 0)
+        End Using
     End Sub
     ''' <summary>
     ''' This needs Imagen, which Resize creates.
@@ -273,7 +275,9 @@ Public Class K2Croma
         Next
 
         ' Drawing at once makes the change show without waiting for Paint.
-        Me.CreateGraphics().DrawImage(Imagen.ToImage, 0, 0)
+        Using Pantalla As Graphics = Me.CreateGraphics(), Dibujo As Image = Imagen.ToImage
+            Pantalla.DrawImage(Dibujo, 0, 0)
+        End Using
     End Sub
     Private Sub K2Croma_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Imagen = Nothing
@@ -332,7 +336,7 @@ Public Class K2Croma
         If Contenedor IsNot Nothing Then
             If BarraVisible Then
                 ' Barra is added to the parent, not to this control, so it can sit to the right of
-                ' the control. Because of this, Disposed removes it from the parent.
+                ' the control. Because of this, Disposed removes it from the parent and disposes it.
                 If Not Contenedor.Controls.Contains(Barra) Then Contenedor.Controls.Add(Barra)
                 Barra.Height = Me.Height + 18
                 Barra.Left = Me.Left + Me.Width + 15
@@ -343,6 +347,7 @@ Public Class K2Croma
     End Sub
     Private Sub K2Croma_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
         If Contenedor IsNot Nothing Then Contenedor.Controls.Remove(Barra)
+        Barra.Dispose()
     End Sub
     Private Sub Barra_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Barra.MouseUp
         PosicionInicioBarra()

@@ -384,6 +384,8 @@ Public Module K2Drawing
 							Me.Pixel(X, Y) = False
 						End If
 					Next
+					' Each row is padded to a multiple of four bytes: Width Mod 4 of them.
+					P.Position += Me.Width Mod 4
 				Next
 			End If
 			P.Dispose()
@@ -518,7 +520,7 @@ Public Module K2Drawing
 					End If
 					Coincide = True
 					If ColoresOKLimite < 2000 Then
-						For C2 As Integer = 0 To ColoresOKLimite
+						For C2 As Integer = 0 To ColoresOKLimite - 1
 							If ColoresOK(C2).R = ColorAux1.R And ColoresOK(C2).G = ColorAux1.G And ColoresOK(C2).B = ColorAux1.B Then
 								Coincide = False
 								Exit For
@@ -531,21 +533,21 @@ Public Module K2Drawing
 					End If
 				Next
 			Next
-			If ColoresOKLimite = 0 Then Return New K2Drawing.Mascara((XX + 1), (YY + 1))
+			If ColoresOKLimite = 0 Then GP.Dispose() : Return New K2Drawing.Mascara((XX + 1), (YY + 1))
 			Inicio = New System.Drawing.Point(CInt(PosicionPincel.X + (GrosorPincel / 2)), CInt(PosicionPincel.Y + (GrosorPincel / 2)))
 			Termita.UltimaDireccion = TermitaDireccion.Arriba
 			'buscador
 			Do
 				Buscador += 1
 				' Caps the walk, so an outline that never closes ends with an empty mask.
-				If Buscador > 40000 Then Return New K2Drawing.Mascara((XX + 1), (YY + 1))
+				If Buscador > 40000 Then GP.Dispose() : Return New K2Drawing.Mascara((XX + 1), (YY + 1))
 				If Inicio.X >= 1 And Inicio.X <= XX And Inicio.Y >= 1 And Inicio.Y <= YY Then
 					If Mascara.Pixel(Inicio.X, Inicio.Y) Then
 						If Inicio.X <= Limite.X And Inicio.Y <= Limite.Y Then
 							'comprueba color
 							Coincide = False
 							ColorAux1 = Imagen.Pixel(Inicio.X, Inicio.Y)
-							For C2 As Integer = 0 To ColoresOKLimite
+							For C2 As Integer = 0 To ColoresOKLimite - 1
 								' Sensibilidad2 is one more than Sensibilidad and the tests are
 								' strict, so a channel matches when it differs by at most
 								' Sensibilidad. With 10, a red of 100 matches 90 through 110.
@@ -590,6 +592,7 @@ Public Module K2Drawing
 			G.Clear(System.Drawing.Color.White)
 			G.FillPath(System.Drawing.Brushes.Black, GP)
 			G.Dispose()
+			GP.Dispose()
 			Dim MascaraAux As New K2Drawing.Mascara(ImagenAux)
 			ImagenAux.Dispose()
 			Return MascaraAux
@@ -1003,7 +1006,7 @@ Public Module K2Drawing
 					Next
 				Next
 				' Bytes left after an unpadded read mean the rows carry padding, so the data is
-				' read again, skipping three bytes after each row.
+				' read again, skipping the Width Mod 4 bytes that end each row.
 				If P.ReadByte() <> -1 Then 'Comprueba Byte Nulo al FINAL
 					P.Position = 54
 					For Y = Me.YY To 0 Step -1
@@ -1013,9 +1016,7 @@ Public Module K2Drawing
 							Me.Pixel(X, Y).R = P.ReadByte
 							Me.Pixel(X, Y).A = 255
 						Next
-						P.ReadByte()
-						P.ReadByte()
-						P.ReadByte()
+						P.Position += Me.Width Mod 4
 					Next
 				End If
 			End If
@@ -1066,6 +1067,7 @@ Public Module K2Drawing
 						Me.Pixel(X, Y).R = R
 						Me.Pixel(X, Y).A = 255
 					Next
+					P.Position += Me.Width Mod 4
 				Next
 			End If
 			P.Dispose()

@@ -102,7 +102,7 @@ Public Class K2Fecha '.NET8
                 If Mid(value, 1, 1) = "'" Then
                     value = Mid(value, 2)
                 End If
-                If Mid(value, value.Length, 1) = "'" Then
+                If value <> "" AndAlso Mid(value, value.Length, 1) = "'" Then
                     value = Mid(value, 1, value.Length - 1)
                 End If
                 'limpia hora si la trajera
@@ -407,7 +407,7 @@ Public Class K2Fecha '.NET8
                     Dia = Val(Mid(T.Text, 1, 1))
                     Mes = Val(Mid(T.Text, 2, 2))
                     Año = Val(Mid(T.Text, 4, 2))
-                    If Mid(T.Text, 4, 2) = "00" Then Año = 2000
+                    If Año > Now.Year Mod 100 Then Año = Año + 1900 Else Año = Año + 2000
                 End If
                 If L = 6 Then
                     Dia = Val(Mid(T.Text, 1, 2))

@@ -150,7 +150,7 @@ Partial Public Class K2Hora
                 ' A date is formatted to six digits and goes through the length-6 branch of
                 ' Comprueba.
                 If IsDate(value) Then
-                    MyBase.Text = Format(value, "hhmmss")
+                    MyBase.Text = Format(value, "HHmmss")
                 Else
                     MyBase.Text = Format(value, "000000")
                 End If
@@ -195,9 +195,8 @@ Partial Public Class K2Hora
 
     Public Function ValorFecha(ByVal Fecha As Date) As Date
         Comprueba()
-        ' The string is converted to Date implicitly, so it is parsed using the current culture's
-        ' date order.
-        Return Format(Fecha, "dd/MM/yyyy ") & MyBase.Text
+        ' The day of Fecha with the time of the box; a blank box gives midnight.
+        Return Fecha.Date.AddHours(Hora).AddMinutes(Minutos).AddSeconds(Segundos)
     End Function
     Private Sub Comprueba()
         Dim Hora As Integer

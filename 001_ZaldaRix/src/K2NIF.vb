@@ -182,15 +182,17 @@ Public Class K2NIF
     End Property
     Public Property SQL() As String
         Get
-            ' The value is wrapped in single quotes. The setter removes at most one leading and
-            ' one trailing quote: "'B1234'" becomes "B1234".
-            Return "'" & T.Text & "'"
+            ' The value is wrapped in single quotes, with each quote inside it doubled. The setter
+            ' removes at most one leading and one trailing quote and undoes the doubling:
+            ' "'B1234'" becomes "B1234".
+            Return SQLText(T.Text)
 
         End Get
         Set(valor As String)
             If valor <> "" Then
                 If Mid(valor, 1, 1) = "'" Then valor = Mid(valor, 2)
-                If Mid(valor, (valor.Length), 1) = "'" Then valor = Mid(valor, 1, (valor.Length - 1))
+                If valor <> "" AndAlso Mid(valor, (valor.Length), 1) = "'" Then valor = Mid(valor, 1, (valor.Length - 1))
+                valor = Replace(valor, "''", "'")
             End If
 
             AntesDeCambio = T.Text

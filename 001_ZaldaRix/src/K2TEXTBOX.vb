@@ -76,7 +76,8 @@ Public Class K2TextBox
                     If (Key < 48 Or Key > 57) And ((Key <> 44 And Key <> 46) Or Decimales = 0) And Key <> 45 And Key <> 8 Then
                         e.Handled = True
                     Else
-                        TextoBase = Text
+                        ' The selected text is about to be replaced, so only the rest counts.
+                        TextoBase = Mid(Text, 1, SelectionStart) & Mid(Text, SelectionStart + SelectionLength + 1)
                         ' N is the 1-based position of the decimal separator, 0 when there is
                         ' none.
                         N = InStr(TextoBase, SeparadorDecimal)
@@ -152,10 +153,10 @@ Public Class K2TextBox
                 Me.N = 1
             End If
         Next N
-        ' R is the last character. A trailing separator is kept unformatted so Format does not
-        ' drop it while the user types decimals. A trailing thousands separator is turned into the
-        ' decimal one.
-        If (R = SeparadorDecimal Or R = SeparadorMillar) And Me.Decimales <> 0 Then
+        ' R is the last character. While the user types decimals, a trailing separator is kept
+        ' unformatted so Format does not drop it, and a trailing thousands separator is turned
+        ' into the decimal one. The final format pass goes on.
+        If (R = SeparadorDecimal Or R = SeparadorMillar) And Me.Decimales <> 0 And Not SoloFormato Then
             If R = SeparadorMillar Then
                 Text = Mid(Cad, 1, Len(Cad) - 1) & SeparadorDecimal
                 Me.SelectionStart = Len(Cad)

@@ -6,11 +6,12 @@ Friend Class Localidades
     Friend Event Cancelar()
 
     ''' <summary>
-    ''' Every close request is cancelled and reported as Cancelar, so the form never closes itself;
-    ''' the caller must hide or dispose it.
+    ''' Every close request is reported as Cancelar. A close by the user is cancelled, so the form
+    ''' never closes itself and the caller must hide or dispose it; closes from the application or
+    ''' the system go ahead.
     ''' </summary>
     Private Sub Municipios_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = True
+        If e.CloseReason = CloseReason.UserClosing Then e.Cancel = True
         RaiseEvent Cancelar()
     End Sub
 
