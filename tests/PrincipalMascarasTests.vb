@@ -54,6 +54,9 @@ Public Class PrincipalMascarasTests
             Pulsa(P, "BEliminarMacara")
             Assert.Equal(15, Lista(P).Items.Count)
             Assert.DoesNotContain("Cielo", Lista(P).Items.Cast(Of String))
+            ' Queda elegido el fondo, que no tiene borde animado.
+            Assert.Equal(0, CInt(Lee(P, "MascaraSeleccionada")))
+            Assert.False(CType(Lee(P, "Timer1"), Timer).Enabled)
         End Using
     End Sub
 

@@ -123,6 +123,11 @@ Public Class PrincipalResultadoTests
             Assert.True(Pixel(P, 20, 20))
             Assert.True(Pixel(P, 100, 100) And Pixel(P, 100, 102) And Pixel(P, 102, 100))
             Assert.True(CType(Lee(P, "BEditarResultado"), Button).Enabled)
+            ' De vuelta al editor, deshacer no trae las pinceladas de la vez anterior.
+            CType(Lee(P, "BEditarResultado"), Button).PerformClick()
+            Llama(Editor, "OnKeyPress", New KeyPressEventArgs(ChrW(26)))
+            Assert.True(CType(Lee(Editor, "Imagen"), Mascara).Pixel(50, 50))
+            Editor.Close()
             Assert.False(CType(Lee(P, "BTamañoX"), TrackBar).Enabled)
             CType(Lee(P, "LCDVerdeNegro"), ToolStripMenuItem).PerformClick()
             Assert.True(Pixel(P, 20, 20))

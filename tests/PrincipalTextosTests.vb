@@ -80,6 +80,18 @@ Public Class PrincipalTextosTests
             CType(Lee(Editor, "T1"), TextBox).Text = ""
             CType(Lee(Editor, "Button1"), Button).PerformClick()
             Assert.Equal(0, CInt(Lee(P, "TotalTextos")))
+
+            ' Con quince textos no se ofrece otro, aunque antes se haya pasado por uno de ellos.
+            For I As Integer = 0 To 14
+                CType(Lee(NuevoTexto(P, 10 + 30 * (I Mod 8), 20 + 60 * (I \ 8), "X"), "Button1"), Button).PerformClick()
+            Next
+            Dim Tercero As Mascara = CType(Lee(P, "MascaraTextos"), Mascara())(3)
+            Dim Sobre As Point = (From Y In Enumerable.Range(0, 256) From X In Enumerable.Range(0, 480) Where Tercero.Pixel(X, Y) Select New Point(X, Y)).First()
+            Raton(P, "MouseMove", Cuadro2.X + Sobre.X, Cuadro2.Y + Sobre.Y)
+            Assert.Equal(3, CInt(Lee(P, "TextoSeleccionado")))
+            Raton(P, "MouseMove", Cuadro2.X + 300, Cuadro2.Y + 200)
+            Raton(P, "MouseUp", Cuadro2.X + 300, Cuadro2.Y + 200)
+            Assert.Equal(15, CInt(Lee(P, "TotalTextos")))
         End Using
     End Sub
 

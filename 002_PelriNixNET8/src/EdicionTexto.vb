@@ -23,16 +23,19 @@ Public Class EdicionTexto
         InitializeComponent()
 
         ' Agregue cualquier inicialización después de la llamada a InitializeComponent().
-        For Each fuente As Drawing.FontFamily In New Drawing.Text.InstalledFontCollection().Families
+        Dim Instaladas As New Drawing.Text.InstalledFontCollection()
+        For Each fuente As Drawing.FontFamily In Instaladas.Families
             ' Families that cannot build a regular 8-point font are left out of the list.
             Try
                 Dim F As New Drawing.Font(fuente.Name, 8)
+                F.Dispose()
                 Me.NombreFuente.Items.Add(fuente.Name)
             Catch ex As Exception
 
             End Try
 
         Next
+        Instaladas.Dispose()
 
         NombreFuente.SelectedItem = "Microsoft Sans Serif"
         Bloquea = False

@@ -10,6 +10,8 @@ Public Class FormularioResultado
     Dim IM As Bitmap
     Dim XX, YY, TY, TX As Integer
     Dim Pintar As Boolean
+    ''' <summary>True once the current stroke has changed a cell, so it earns an undo step.</summary>
+    Dim Pintado As Boolean
     Dim Pintura As Boolean = True
 
     'Pincel
@@ -68,8 +70,10 @@ Public Class FormularioResultado
 
         PresentaResultado()
 
-        ' Slot 0 holds the loaded image; undoing past it restores that image and beeps.
+        ' Slot 0 holds the loaded image; undoing past it restores that image and beeps. The strokes
+        ' of an earlier image are dropped.
         MascaraDesacer(0) = New ZaldaRix.K2Drawing.Mascara(Imagen)
+        NumeroDesacer = 0
     End Sub
 
     Private Sub PresentaResultado()
@@ -130,7 +134,9 @@ Public Class FormularioResultado
 
         Graphi.Dispose()
 
-        Me.CreateGraphics.DrawImage(IM, Posicion)
+        Using Pantalla As Graphics = Me.CreateGraphics
+            Pantalla.DrawImage(IM, Posicion)
+        End Using
     End Sub
 
     Private Sub FormularioResultado_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
@@ -152,6 +158,8 @@ Public Class FormularioResultado
 
     Private Sub FormularioResultado_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
         Pintar = True
+        ' A press starts a new stroke, so its first cell is painted even where the last one ended.
+        UX = Integer.MinValue
 
         ' Cells sit 5 pixels apart; the offset of 2 and the rounding map every pixel of a cell to
         ' its index.
@@ -177,7 +185,8 @@ Public Class FormularioResultado
     Private Sub FormularioResultado_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
         Pintar = False
 
-        Call GuardaDesacer()
+        If Pintado Then Call GuardaDesacer()
+        Pintado = False
     End Sub
     Private Sub Pinta()
         ' Moving within the same cell does not repaint it.
@@ -202,6 +211,7 @@ Public Class FormularioResultado
                 For OT = 0 To TamañoPincel
                     For EC = 0 To 50
                         If XXX + Pincel(OT, EC).X = XV And YYY + Pincel(OT, EC).Y = YV Then
+                            If Imagen.Pixel(XV, YV) <> Pintura Then Pintado = True
                             Imagen.Pixel(XV, YV) = Pintura
                             Exit For
                         End If

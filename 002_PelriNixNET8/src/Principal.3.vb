@@ -36,6 +36,7 @@ Partial Public Class Principal
             ' by LY+1 area is left clear. With LX = 127, columns 128 to 479 are shaded.
             g.FillRectangle(b, LX + 1, 0, 479 - LX, 256)
             g.FillRectangle(b, 0, LY + 1, LX + 1, 255 - LY)
+            b.Dispose()
             g.Dispose()
             If CrearMapa = True Then
                 MapaOrigen = Nothing
@@ -58,10 +59,14 @@ Partial Public Class Principal
     Private Sub PresentaPreMuestra()
         ' CreateGraphics draws straight onto the form, so this is lost on the next repaint of that
         ' area.
-        Me.CreateGraphics.DrawImage(Muestra, Cuadro1)
+        Using Pantalla As Graphics = Me.CreateGraphics
+            Pantalla.DrawImage(Muestra, Cuadro1)
+        End Using
     End Sub
     Private Sub PresentaMuestra()
-        Me.CreateGraphics.DrawImage(Mapa.ToImage, Cuadro1)
+        Using Pantalla As Graphics = Me.CreateGraphics, Dibujo As Image = Mapa.ToImage
+            Pantalla.DrawImage(Dibujo, Cuadro1)
+        End Using
     End Sub
     Private Sub AgregaMascara(ByVal Location As Point)
         ' Slot 16 holds the brush size of the selected mask.
@@ -201,8 +206,9 @@ Partial Public Class Principal
                             TextoSeleccionado = T
                         End If
                     Next
-                    ' A new text is offered only while TextoSeleccionado is below 16.
-                    If TextoSeleccionado < 16 And EditarTexto = False Then
+                    ' A new text is offered only while fewer than 15 texts exist, since 15 is the
+                    ' last slot of Textos.
+                    If TotalTextos < 15 And EditarTexto = False Then
                         NuevoTexto = True
                         Me.Cursor = Cursors.IBeam
                     Else
@@ -304,6 +310,7 @@ Partial Public Class Principal
         If Bloquea = False Then
             Dim BR As SolidBrush
             BR = New SolidBrush(ColorLCDPositivo)
+            If ResultadoProcesado IsNot Nothing Then ResultadoProcesado.Dispose()
             ResultadoProcesado = Nothing
             ' LX and LY are the last included coordinates, which makes the bitmap LX+1 by LY+1.
             ResultadoProcesado = New Bitmap(LX + 1, LY + 1)
@@ -318,8 +325,11 @@ Partial Public Class Principal
                 Next
             Next
             G.Dispose()
-            Me.CreateGraphics.DrawImage(ResultadoProcesado, Cuadro2.X, Cuadro2.Y, LX + 1, LY + 1)
-            Me.CreateGraphics.DrawRectangle(Pens.Gold, Cuadro2.Left - 1, 72, LX + 2, LY + 2)
+            BR.Dispose()
+            Using Pantalla As Graphics = Me.CreateGraphics
+                Pantalla.DrawImage(ResultadoProcesado, Cuadro2.X, Cuadro2.Y, LX + 1, LY + 1)
+                Pantalla.DrawRectangle(Pens.Gold, Cuadro2.Left - 1, 72, LX + 2, LY + 2)
+            End Using
         End If
     End Sub
     'Barra de ampliación
@@ -451,8 +461,10 @@ Partial Public Class Principal
         Next
         IniciaVariables()
         CargaConfiguracion()
-        Me.CreateGraphics.DrawRectangle(Pens.Gold, Cuadro1.Left - 1, 72, 481, 257)
-        Me.CreateGraphics.DrawRectangle(Pens.Gold, Cuadro2.Left - 1, 72, 481, 257)
+        Using Pantalla As Graphics = Me.CreateGraphics
+            Pantalla.DrawRectangle(Pens.Gold, Cuadro1.Left - 1, 72, 481, 257)
+            Pantalla.DrawRectangle(Pens.Gold, Cuadro2.Left - 1, 72, 481, 257)
+        End Using
         BloqueaResultado()
         BDesbloquearResultado.BackColor = Color.Gainsboro
         CambioTamañoResultado()

@@ -240,7 +240,9 @@ Partial Public Class Principal
 
         ' Draws straight onto the form rather than into a stored image, so the brush and ring last
         ' only until the next repaint or tick.
-        CreateGraphics.DrawImage(Resultado.ToImage, Cuadro1)
+        Using Pantalla As Graphics = CreateGraphics(), Dibujo As Image = Resultado.ToImage
+            Pantalla.DrawImage(Dibujo, Cuadro1)
+        End Using
     End Sub
 
     Private Sub BZeroBrillo_Click(sender As Object, e As EventArgs) Handles BZeroBrillo.Click
@@ -498,9 +500,9 @@ Partial Public Class Principal
 
         CambiosEnProyecto = True
 
-        ' Starts at 1, so an empty mask divides by one instead of zero. The mean then comes out as
-        ' 0, and the minimum stays at 256.
-        Dim areas As Integer = 1
+        ' Counts the pixels of the mask. An empty mask divides by one instead of zero, so the mean
+        ' comes out as 0, and the minimum stays at 256.
+        Dim areas As Integer = 0
         MediaGrises = 0
         MaximoGrises = 0
         MinimoGrises = 256
@@ -530,7 +532,7 @@ Partial Public Class Principal
         Next
         ' Grey values run from 0 to 255 and are halved to the slider scale. A maximum of 240 gives
         ' 120, so the amplitude is 40. A mean of 180 gives 90, so the level is 90 / 1.8 = 50.
-        MediaGrises = MediaGrises / areas / 2
+        MediaGrises = MediaGrises / Math.Max(areas, 1) / 2
 
         MaximoGrises = MaximoGrises / 2
         MinimoGrises = MinimoGrises / 2
@@ -681,13 +683,14 @@ Partial Public Class Principal
         Mascaras.SelectedIndex = 0
 
         ' With only the base entry left, masks are switched off and the picture tools come back.
-        ' Otherwise the border animation restarts for the remaining masks.
+        ' Otherwise the border animation restarts, as elsewhere only for a mask other than the
+        ' base entry that is now selected.
         If Mascaras.Items.Count = 1 Then 'Vuelve llamara a mascaras selected index change en la linea arriba
             MascarasActivas = False
             BloqueaEdicionMascara()
             DesbloqueaEdicionImagen()
         Else
-            Timer1.Start()
+            If MascaraSeleccionada <> 0 Then Timer1.Start()
         End If
 
 

@@ -258,7 +258,9 @@ Partial Public Class Principal
             Imagen.Pixel(X2, Yinicio) = Oro
             Imagen.Pixel(X2, YFin) = Oro
         Next
-        CreateGraphics.DrawImage(Imagen.ToImage, 1052, 370)
+        Using Pantalla As Graphics = CreateGraphics(), Dibujo As Image = Imagen.ToImage
+            Pantalla.DrawImage(Dibujo, 1052, 370)
+        End Using
         Imagen = Nothing
     End Sub
 #End Region
@@ -345,8 +347,10 @@ Partial Public Class Principal
         LY = 257 - BTamañoY.Value * 2
         ' Paints the area right of and below the result grey so a smaller size covers what was
         ' drawn before.
-        CreateGraphics.FillRectangle(Pincel, Cuadro2.Left + LX + 2, Cuadro2.Top - 1, 480 - LX, 258)
-        CreateGraphics.FillRectangle(Pincel, Cuadro2.Left - 1, Cuadro2.Top + LY + 2, LX + 3, 257 - LY)
+        Using Pantalla As Graphics = CreateGraphics()
+            Pantalla.FillRectangle(Pincel, Cuadro2.Left + LX + 2, Cuadro2.Top - 1, 480 - LX, 258)
+            Pantalla.FillRectangle(Pincel, Cuadro2.Left - 1, Cuadro2.Top + LY + 2, LX + 3, 257 - LY)
+        End Using
         CreaMuestraOrigen(True)
         PresentaResultado()
     End Sub
@@ -535,6 +539,7 @@ Partial Public Class Principal
             Puntos = New Point() {New Point(CInt(X1), CInt(Y1)), New Point(CInt(X2), CInt(Y2)), New Point(CInt(X3), CInt(Y3))}
         End If
         Dim Lado As Integer = CInt(LadoMayor * 1.3)
+        If ImagenOrigenAmpliado Is Nothing = False Then ImagenOrigenAmpliado.Dispose()
         ImagenOrigenAmpliado = New Bitmap(Lado, Lado)
         Dim Grafico As Graphics = Graphics.FromImage(ImagenOrigenAmpliado)
         Grafico.DrawImage(ImagenOrigen, Puntos)

@@ -40,10 +40,6 @@ Partial Public Class Principal
             RutaProyecto = SaveFile.FileName
         End If
 
-        ' FileMode.CreateNew below fails if the file already exists, so the old file is deleted
-        ' first.
-        If Dir(RutaProyecto) <> "" Then Kill(RutaProyecto)  'Si existe lo borro
-
         LGZIP = Nothing
         LGStream = New MemoryStream
 
@@ -266,17 +262,20 @@ Partial Public Class Principal
         For n = 1 To 4
 
             ImgAux = Nothing
+            Dim Copia As Bitmap = Nothing
 
             Select Case n
                 Case 1
-                    ImgAux = New ImagenARGB(New Bitmap(ImagenOrigen))
+                    Copia = New Bitmap(ImagenOrigen)
                 Case 2
-                    ImgAux = New ImagenARGB(New Bitmap(ImagenOrigenAmpliado))
+                    Copia = New Bitmap(ImagenOrigenAmpliado)
                 Case 3
-                    ImgAux = New ImagenARGB(New Bitmap(Muestra))
+                    Copia = New Bitmap(Muestra)
                 Case 4
-                    ImgAux = New ImagenARGB(New Bitmap(ResultadoProcesado))
+                    Copia = New Bitmap(ResultadoProcesado)
             End Select
+            ImgAux = New ImagenARGB(Copia)
+            Copia.Dispose()
 
             ' Each image is written as width minus one and height minus one, then four bytes per
             ' pixel in A, R, G, B order. A 100 by 50 image takes 8 + 20000 bytes.
@@ -387,6 +386,10 @@ Partial Public Class Principal
 
         ' The file is created only after every field has been serialised into memory.
         LGZIP = LGStream.ToArray()
+
+        ' FileMode.CreateNew below fails if the file already exists, so the old file is deleted
+        ' now that the new data is ready.
+        If Dir(RutaProyecto) <> "" Then Kill(RutaProyecto)  'Si existe lo borro
 
         Dim LGArchivo As New System.IO.FileStream(RutaProyecto, System.IO.FileMode.CreateNew)
         Dim LGCompress As New System.IO.Compression.GZipStream(LGArchivo, System.IO.Compression.CompressionMode.Compress)

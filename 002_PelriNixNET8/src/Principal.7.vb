@@ -517,10 +517,13 @@ Partial Public Class Principal
         FileOpen(1, Ruta, OpenMode.Input)
         ' "Lenguaje=" is nine characters, so the value starts at character 10. For example,
         ' "Lenguaje=2" gives "2", which becomes 2. An empty file makes LineInput throw, and a
-        ' non-numeric value makes CInt throw. In both cases the file is still open when the
+        ' non-numeric value makes CInt throw. In both cases the file is closed before the
         ' exception leaves.
-        Tipo = CInt(Mid(LineInput(1), 10))
-        FileClose(1)
+        Try
+            Tipo = CInt(Mid(LineInput(1), 10))
+        Finally
+            FileClose(1)
+        End Try
 
         ' Any number other than 2, including 1 and 0, selects Spanish.
         If Tipo = 2 Then

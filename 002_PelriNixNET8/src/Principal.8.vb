@@ -139,9 +139,13 @@ Partial Public Class Principal
         e.Graphics.FillRectangle(Brushes.DimGray, Cuadro2.Left - 1, Cuadro2.Top + LY + 2, LX + 3, 257 - LY)
         If Bloquea = True Then Exit Sub
         If MascarasActivas And MascaraSeleccionada <> 0 Then
-            e.Graphics.DrawImage(Mascara(MascaraSeleccionada).BordeMascaraAnimado(Mapa, False).ToImage, Cuadro1)
+            Using Dibujo As Image = Mascara(MascaraSeleccionada).BordeMascaraAnimado(Mapa, False).ToImage
+                e.Graphics.DrawImage(Dibujo, Cuadro1)
+            End Using
         Else
-            e.Graphics.DrawImage(Mapa.ToImage, Cuadro1)
+            Using Dibujo As Image = Mapa.ToImage
+                e.Graphics.DrawImage(Dibujo, Cuadro1)
+            End Using
         End If
         If ResultadoProcesado IsNot Nothing Then
             e.Graphics.DrawImage(ResultadoProcesado, Cuadro2.X, Cuadro2.Y, LX + 1, LY + 1)
