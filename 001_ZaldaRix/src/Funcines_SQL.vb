@@ -93,7 +93,8 @@ Public Module Funcines_SQL
                     End If
 
                     Letra = Right(NifM, 1)
-                    If Asc(Letra) > Asc("@") And Asc(Letra) < Asc("[") Then Muestra = Muestra + Letra
+                    ' Without digits Muestra is already the whole text, trailing letter included.
+                    If Val(Nada) <> 0 And Asc(Letra) > Asc("@") And Asc(Letra) < Asc("[") Then Muestra = Muestra + Letra
                     NifM = Muestra
 
                     If Len(NifM) >= 1 Then
