@@ -26,7 +26,7 @@ Public Class K2CodigoPostalTests
             ' Un codigo de dos localidades: la provincia y la lista para elegir.
             Teclea(C, "28189")
             Assert.Equal("MADRID", C.ProvinciaText)
-            Dim Elegir As Form = Lee(C, "MM")
+            Dim Elegir As Form = Lee(C, "VentanaLocalidades")
             Dim Lista As ListBox = Lee(Elegir, "Lista")
             Assert.Equal({"Patones", "Torremocha de Jarama"}, Lista.Items.Cast(Of String).ToArray())
             Lista.SelectedIndex = 1
@@ -52,7 +52,7 @@ Public Class K2CodigoPostalTests
             F.Controls.Add(C)
             F.Show()
             CType(Lee(C, "Button2"), Button).PerformClick()
-            Dim Busqueda As Form = Lee(C, "M2")
+            Dim Busqueda As Form = Lee(C, "VentanaBusqueda")
             Dim Provincia As ComboBox = Lee(Busqueda, "Provincia")
             Dim Localidad As ComboBox = Lee(Busqueda, "Localidad")
             Assert.Equal({"Barcelona", "Madrid", "Sevilla"}, Enumerable.Range(0, Provincia.Items.Count).Select(Function(I) Provincia.GetItemText(Provincia.Items(I))).ToArray())

@@ -48,7 +48,7 @@ Public Class Digito
     ''' segment only). ImagenDigito uses the same indices.
     ''' </summary>
     Dim D(11) As Di
-    Private Refreca As Boolean
+    Private Refresca As Boolean
     Dim TipoDigito As Tipo
     Dim ImagenDigito(11) As Image
     Private Sub Digito_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -90,9 +90,9 @@ Public Class Digito
             ' Repaint only when the value changes. The test compares the raw input, before the
             ' mapping below.
             If Valor <> Value Then
-                Refreca = True
+                Refresca = True
             Else
-                Refreca = False
+                Refresca = False
             End If
             Valor = Value
             ''''' En Value debe entrar un n/'u/'mero comprendido entre 0 y 11, si sobrepasa el l/'i/'mite lo dejamos en el l/'i/'mite marcado.
@@ -103,7 +103,7 @@ Public Class Digito
             ' Paint relies on as an index.
             If Valor = -1 Then Valor = 10
             If Valor = -2 Then Valor = 11
-            If Refreca Then
+            If Refresca Then
                 Me.Refresh()
             End If
         End Set

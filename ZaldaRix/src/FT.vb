@@ -4,7 +4,7 @@ Public Module FT
 	''' is the space that AbreviaTexto puts between words; the searches stop at index 6.
 	''' </summary>
 	Private ReadOnly ESeparador() As String = {" ", ".", "-", "_", "/", "\", ":", " "}
-	Private ReadOnly EPalabrasInrrelevantesFotos() As String = {"foto", "fotos", "imagen", "imagenes", "photo", "photos", "image", "images", "picture", "pictures"}
+	Private ReadOnly EPalabrasIrrelevantesFotos() As String = {"foto", "fotos", "imagen", "imagenes", "photo", "photos", "image", "images", "picture", "pictures"}
 	Private ReadOnly EVocales() As String = {"a", "e", "i", "o", "u", "á", "é", "í", "ó", "ú"}
 
 
@@ -222,10 +222,10 @@ Public Module FT
 			' "playa 2".
 			If Palabra.Length > 2 Or Val(Palabra) <> 0 Or Palabra = "0" Or PalabraL = "yo" Then
 				EsIrrelevante = False
-				' 9 is the last index of EPalabrasInrrelevantesFotos. The list is lower case, so
+				' 9 is the last index of EPalabrasIrrelevantesFotos. The list is lower case, so
 				' it is matched against PalabraL.
 				For K As Integer = 0 To 9
-					If PalabraL = EPalabrasInrrelevantesFotos(K) Then EsIrrelevante = True : Exit For
+					If PalabraL = EPalabrasIrrelevantesFotos(K) Then EsIrrelevante = True : Exit For
 				Next
 				If EsIrrelevante = False Then
 					If Resultado <> "" Then Resultado = Resultado & " "

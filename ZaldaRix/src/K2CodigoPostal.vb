@@ -1,7 +1,7 @@
 Public Class K2CodigoPostal
 
-    Private WithEvents MM As New Localidades
-    Private WithEvents M2 As New BusquedaCodigoPostal
+    Private WithEvents VentanaLocalidades As New Localidades
+    Private WithEvents VentanaBusqueda As New BusquedaCodigoPostal
 
     Private AntesDeCambioCodigo As String
     Private AntesDeCambioProvincia As String
@@ -233,7 +233,7 @@ Public Class K2CodigoPostal
             ' closes it on its own.
             If SQLConnection1.State = ConnectionState.Closed Then SQLConnection1.Open()
 
-            Dim Numberoe As Integer = 0
+            Dim CodigoAnterior As Integer = 0
             Dim CodigoB As Integer = 0
 
             SQLCommand1.Parameters.Clear()
@@ -272,23 +272,23 @@ Public Class K2CodigoPostal
                     SQLConnection1.Close()
                     Exit Sub
                 End If
-                Numberoe = Readers1("Code")
+                CodigoAnterior = Readers1("Code")
                 Readers1.Close()
                 ' The nearest smaller code is accepted only when it shares the thousands part,
                 ' e.g. 28015 and 28013 both give 28. Otherwise both fields are cleared and no
                 ' message is shown.
-                If Int(TCodigo.Valor / 1000) <> Int(Numberoe / 1000) Then
+                If Int(TCodigo.Valor / 1000) <> Int(CodigoAnterior / 1000) Then
                     TProvincia.Text = "" : TLocalidad.Text = ""
                     SQLConnection1.Close()
                     Exit Sub
                 Else
-                    CargaCodigo(Numberoe)
+                    CargaCodigo(CodigoAnterior)
                     MsgBox("El código postal introducido parece no ser válido." & Chr(13) & "Puede ser que la localidad mostrada no sea correcta.", MsgBoxStyle.Information)
                 End If
 
             ElseIf Readers1("Total") > 1 Then
-                MM.Lista.Items.Clear()
-                MM.Label1.Text = "El Código Postal " & TCodigo.Text & " pertenece a varias localidades. Seleccione la que corresponda."
+                VentanaLocalidades.Lista.Items.Clear()
+                VentanaLocalidades.Label1.Text = "El Código Postal " & TCodigo.Text & " pertenece a varias localidades. Seleccione la que corresponda."
                 Readers1.Close()
                 Dim Provin As String = ""
 
@@ -298,7 +298,7 @@ Public Class K2CodigoPostal
                 SQLCommand1.Parameters.AddWithValue("Numero", TCodigo.Valor)
                 Readers1 = SQLCommand1.ExecuteReader()
                 Do While Readers1.Read
-                    MM.Lista.Items.Add(Readers1("Localidad"))
+                    VentanaLocalidades.Lista.Items.Add(Readers1("Localidad"))
                     Provin = Readers1("Provincia")
                 Loop
 
@@ -307,13 +307,13 @@ Public Class K2CodigoPostal
                 ' shown.
                 TProvincia.Text = UCase(Provin)
 
-                ' MM is shown modelessly, so this method carries on and may raise CambioFinalizado
+                ' VentanaLocalidades is shown modelessly, so this method carries on and may raise CambioFinalizado
                 ' with only the province filled. MM_Seleccionado raises it again once a town is
                 ' chosen.
-                MM.Show()
-                MM.Focus()
+                VentanaLocalidades.Show()
+                VentanaLocalidades.Focus()
                 ' More than one row was counted, so index 0 exists.
-                MM.Lista.SelectedIndex = 0
+                VentanaLocalidades.Lista.SelectedIndex = 0
             Else
                 Readers1.Close()
                 CargaCodigo(TCodigo.Valor)
@@ -357,13 +357,13 @@ Public Class K2CodigoPostal
 
     End Sub
 
-    Private Sub MM_Cancelar() Handles MM.Cancelar
-        MM.Hide()
+    Private Sub MM_Cancelar() Handles VentanaLocalidades.Cancelar
+        VentanaLocalidades.Hide()
     End Sub
 
-    Private Sub MM_Seleccionado() Handles MM.Seleccionado
-        MM.Hide()
-        TLocalidad.Text = MM.Lista.SelectedItem
+    Private Sub MM_Seleccionado() Handles VentanaLocalidades.Seleccionado
+        VentanaLocalidades.Hide()
+        TLocalidad.Text = VentanaLocalidades.Lista.SelectedItem
         AntesDeCambioLocalidad = TLocalidad.Text
         RaiseEvent CambioFinalizado()
         TCodigo.Focus()
@@ -378,20 +378,20 @@ Public Class K2CodigoPostal
     End Sub
 
     Private Sub Button2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button2.Click
-        M2.Show()
+        VentanaBusqueda.Show()
     End Sub
 
-    Private Sub M2_Cancelar() Handles M2.Cancelar
-        M2.Hide()
+    Private Sub M2_Cancelar() Handles VentanaBusqueda.Cancelar
+        VentanaBusqueda.Hide()
     End Sub
 
-    Private Sub M2_Seleccionado() Handles M2.Seleccionado
+    Private Sub M2_Seleccionado() Handles VentanaBusqueda.Seleccionado
         ' The digits are taken from the first six characters of the chosen line and formatted with
         ' a group separator, e.g. 8001 becomes 08,001, using the current culture's separator.
-        TCodigo.Text = Format(Val(FG.SoloNumeros(Mid(M2.Lista.SelectedItem.ToString, 1, 6))), "00,000")
-        TProvincia.Text = UCase(M2.Provincia.Text)
+        TCodigo.Text = Format(Val(FG.SoloNumeros(Mid(VentanaBusqueda.Lista.SelectedItem.ToString, 1, 6))), "00,000")
+        TProvincia.Text = UCase(VentanaBusqueda.Provincia.Text)
         Dim fin As Integer
-        Dim Cade As String = M2.Localidad.Text
+        Dim Cade As String = VentanaBusqueda.Localidad.Text
         fin = InStr(Cade, "(CAPITAL)")
         If fin <> 0 Then
             ' The suffix is cut together with the space before it: in "MADRID (CAPITAL)" the match
@@ -399,7 +399,7 @@ Public Class K2CodigoPostal
             Cade = Mid(Cade, 1, fin - 2)
         End If
         TLocalidad.Text = Cade
-        M2.Hide()
+        VentanaBusqueda.Hide()
         AntesDeCambioCodigo = TCodigo.Text
         AntesDeCambioProvincia = TProvincia.Text
         AntesDeCambioLocalidad = TLocalidad.Text

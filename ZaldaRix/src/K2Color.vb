@@ -35,7 +35,7 @@ Public Class K2Color
             Croma.R = value.R
             Croma.G = value.G
             Croma.B = value.B
-            CreaImangen()
+            CreaImagen()
             RaiseEvent CambioColor(ColorSeleccionado)
         End Set
     End Property
@@ -69,7 +69,7 @@ Public Class K2Color
         ' maps straight to XS.
         YS = YY - 18 - BarraBrillo.Value
         XS = BarraColor.Value
-        CreaImangen()
+        CreaImagen()
         RaiseEvent CambioColor(ColorSeleccionado)
     End Sub
 
@@ -102,7 +102,7 @@ Public Class K2Color
 
             ' The search needs the gradient without the cross, or the cross pixels could match.
             ' This call also draws nothing on screen.
-            CreaImangen(True)
+            CreaImagen(True)
 
             For X = 9 To XX - 9
                 For Y = 9 To YY - 9
@@ -173,7 +173,7 @@ Public Class K2Color
                 BarraColor.Value = Px - 9
                 XS = Px - 9
                 YS = Py - 9
-                CreaImangen()
+                CreaImagen()
             Else
                 Beep()
             End If
@@ -188,7 +188,7 @@ Public Class K2Color
         Imagen = New ImagenARGB(XX + 1, YY + 1)
         XS = XX - 18
         YS = 0
-        CreaImangen()
+        CreaImagen()
         RaiseEvent CambioColor(ColorSeleccionado)
 
         BarraBrillo.Orientation = Orientation.Vertical
@@ -210,11 +210,11 @@ Public Class K2Color
             ' The margins are cleared to BackColor and the margin cross colour depends on it, so
             ' the image is rebuilt.
             MyBase.BackColor = value
-            CreaImangen()
+            CreaImagen()
         End Set
     End Property
 
-    Private Sub CreaImangen(Optional ByVal SinCruz As Boolean = False)
+    Private Sub CreaImagen(Optional ByVal SinCruz As Boolean = False)
         If Imagen Is Nothing Then
             Exit Sub
         End If
@@ -360,7 +360,7 @@ Public Class K2Color
         XS = XX - 18
         YS = 0
         Imagen = New ImagenARGB(XX + 1, YY + 1)
-        CreaImangen()
+        CreaImagen()
     End Sub
     Private Sub K2Color_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         ' NuevoCambio fires on press, before the CambioColor events of the drag that follows.
@@ -397,7 +397,7 @@ Public Class K2Color
         BarraColor.Value = XS
         BloqueaCalculoBarras = False
 
-        CreaImangen()
+        CreaImagen()
         RaiseEvent CambioColor(ColorSeleccionado)
     End Sub
 

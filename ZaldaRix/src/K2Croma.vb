@@ -127,7 +127,7 @@ Public Class K2Croma
     End Property
 
     'Eventos del ratón para escribir encima.
-    Private Sub Form2_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub K2Croma_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         ' NuevoCambio is raised before the first CambioColor of each press.
         RaiseEvent NuevoCambio() 'Un evento de Form a otros controles con Appearance
         RatonX = e.X
@@ -137,7 +137,7 @@ Public Class K2Croma
         ' This is set after the first colour, so MouseMove only tracks while the button is held.
         RatonPulsado = True
     End Sub
-    Private Sub Form2_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub K2Croma_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         If RatonPulsado = True Then
             RatonX = e.X
             RatonY = e.Y
@@ -163,7 +163,7 @@ Public Class K2Croma
         ColorSeleccionado = RGB(ISeleccionado)
         RaiseEvent CambioColor(ColorSeleccionado)
     End Sub
-    Private Sub Form2_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    Private Sub K2Croma_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         RatonPulsado = False
     End Sub
     'Creación de la imagen

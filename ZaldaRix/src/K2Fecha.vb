@@ -276,10 +276,8 @@ Public Class K2Fecha '.NET8
             Calendario.MinDate = "01/01/" & Str(AñoMinimo)
             Calendario.Visible = True 'ya calculara la altura y anchura al hacerse visible
             Dim ParentAbs As Single, ControlAbsTop As Single
-            ' AltoContenedor holds the parent's width and AnchoContenedor its height. They are
-            ' used that way below.
-            Dim AltoContenedor As Single = Me.Parent.Width 'obtenemos el contendor 7/4/16 tomaremos la altura del form
-            Dim AnchoContenedor As Single = Me.Parent.Height
+            Dim AnchoContenedor As Single = Me.Parent.Width 'obtenemos el contendor 7/4/16 tomaremos la altura del form
+            Dim AltoContenedor As Single = Me.Parent.Height
             ' The parent's and grandparent's offsets are added to turn the control's position into
             ' form coordinates. Nesting deeper than that is not counted.
             If Not IsNothing(Me.Parent.Parent) Then
@@ -292,7 +290,7 @@ Public Class K2Fecha '.NET8
             End If
             ' The calendar is left-aligned with the control when it fits. Otherwise its right edge
             ' lines up with the control's right edge.
-            If (Me.Left + Calendario.Width) < AltoContenedor Then
+            If (Me.Left + Calendario.Width) < AnchoContenedor Then
                 Calendario.Left = Me.Left + ParentAbs
             Else
                 Calendario.Left = Me.Left - Calendario.Width + Me.Width + ParentAbs
@@ -301,7 +299,7 @@ Public Class K2Fecha '.NET8
             ' The calendar opens below the control unless that would come within 75 pixels of the
             ' container's bottom. In that case it opens above, and if that would go above the top
             ' it falls back to below.
-            If (Me.Top + Calendario.Height) < AnchoContenedor - 75 Then 'la barra de estado tambien resta altura a hora lo más facil sería 100
+            If (Me.Top + Calendario.Height) < AltoContenedor - 75 Then 'la barra de estado tambien resta altura a hora lo más facil sería 100
                 Calendario.Top = Me.Top + Me.Height + ControlAbsTop
             Else
                 Calendario.Top = Me.Top - Calendario.Height + ControlAbsTop

@@ -289,7 +289,7 @@ Partial Public Class K2Hora
         End If
     End Sub
 
-    Private Sub K2TextBox_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
+    Private Sub K2Hora_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Enter
         AntesDeCambio = MyBase.Text
         BloqueaEvento = False
     End Sub

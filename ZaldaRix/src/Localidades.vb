@@ -10,7 +10,7 @@ Friend Class Localidades
     ''' never closes itself and the caller must hide or dispose it; closes from the application or
     ''' the system go ahead.
     ''' </summary>
-    Private Sub Municipios_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Localidades_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If e.CloseReason = CloseReason.UserClosing Then e.Cancel = True
         RaiseEvent Cancelar()
     End Sub
