@@ -6,11 +6,9 @@ Public Module Funcines_SQL
     Public Function SQLText(ByVal Texto As String) As String
         Dim PosCom As Integer
         Dim StrCom As String
-        Dim TMP As String
         Dim Txt As String
         StrCom = "'"
-        TMP = Texto
-        Txt = TMP
+        Txt = Texto
         PosCom = 1
         Do While True
             PosCom = InStr(PosCom, Txt, StrCom)
@@ -40,12 +38,12 @@ Public Module Funcines_SQL
     ''' with the culture's group separator in place of the comma.
     ''' </summary>
     Public Function SQLNIF(ByVal NIF As String) As String
-        Dim NIF1 As String = "-"
+        Dim Guion As String = "-"
         Dim NifM As String
         Dim Letra, Muestra As String
         Dim PosNIF As Integer
         Dim NumLeng As Integer
-        Dim CorrSQL, Nada As String
+        Dim CorrSQL, Digitos As String
 
         NifM = UCase(NIF)
         Letra = Right(NifM, 1)
@@ -54,8 +52,8 @@ Public Module Funcines_SQL
                 CorrSQL = Asc(Mid$(NifM, 1, 1))
                 If (CorrSQL > Asc("@") And CorrSQL < Asc("[")) Or (CorrSQL > Asc("/") And CorrSQL < Asc(":")) Then
                     If CorrSQL > Asc("@") And CorrSQL < Asc("[") Then
-                        If Mid$(NifM, 2, 1) <> NIF1 Then
-                            NifM = Mid(NifM, 1, 1) & NIF1 & Mid(NifM, 2, Len(NifM) - 1)
+                        If Mid$(NifM, 2, 1) <> Guion Then
+                            NifM = Mid(NifM, 1, 1) & Guion & Mid(NifM, 2, Len(NifM) - 1)
                         End If
                     End If
                 Else
@@ -63,23 +61,23 @@ Public Module Funcines_SQL
                 End If
 
                 CorrSQL = 0
-                Nada = ""
+                Digitos = ""
                 For PosNIF = 1 To Len(NifM)
                     Letra = Mid(NifM, PosNIF, 1)
                     If Asc(Letra) > Asc("/") And Asc(Letra) < Asc(":") Then
-                        Nada = Nada & Letra
+                        Digitos = Digitos & Letra
                     End If
                 Next
 
                 ' Only the first eight digits count.
-                Nada = Mid$(Nada, 1, 8)
+                Digitos = Mid$(Digitos, 1, 8)
                 If NifM <> "" Then
-                    If Val(Nada) = 0 Then
+                    If Val(Digitos) = 0 Then
                         Muestra = NifM
                     Else
                         Dim Numero As Integer
-                        Numero = CLng(Nada)
-                        NumLeng = Len(Nada)
+                        Numero = CLng(Digitos)
+                        NumLeng = Len(Digitos)
                         ' NumLeng adds one place per group separator, and Right keeps the leading
                         ' zeros, so digits 00123456 format as 00,123,456.
                         If NumLeng > 6 Then NumLeng = NumLeng + 1
@@ -94,15 +92,15 @@ Public Module Funcines_SQL
 
                     Letra = Right(NifM, 1)
                     ' Without digits Muestra is already the whole text, trailing letter included.
-                    If Val(Nada) <> 0 And Asc(Letra) > Asc("@") And Asc(Letra) < Asc("[") Then Muestra = Muestra + Letra
+                    If Val(Digitos) <> 0 And Asc(Letra) > Asc("@") And Asc(Letra) < Asc("[") Then Muestra = Muestra + Letra
                     NifM = Muestra
 
                     If Len(NifM) >= 1 Then
                         CorrSQL = Asc(Right(NifM, 1))
                         If (CorrSQL > Asc("@") And CorrSQL < Asc("[")) Or (CorrSQL > Asc("/") And CorrSQL < Asc(":")) Then
                             If CorrSQL > Asc("@") And CorrSQL < Asc("[") Then
-                                If Mid$(NifM, 1, 2) <> NIF1 Then
-                                    NifM = Mid(NifM, 1, Len(NifM) - 1) & NIF1 & Right(NifM, 1)
+                                If Mid$(NifM, 1, 2) <> Guion Then
+                                    NifM = Mid(NifM, 1, Len(NifM) - 1) & Guion & Right(NifM, 1)
                                 End If
                             End If
                         Else

@@ -407,7 +407,7 @@ Public Module K2Drawing
 						P.WriteByte(0)
 						P.WriteByte(0)
 						P.WriteByte(0)
-						P.WriteByte(CByte(255))
+						P.WriteByte(255)
 					Else
 						P.WriteByte(255)
 						P.WriteByte(255)

@@ -204,33 +204,33 @@ Public Class K2NIF
     End Property
     Public Property BorderStyle() As BorderStyle
         Get
-            Return CType(T, TextBox).BorderStyle
+            Return T.BorderStyle
 
         End Get
         Set(valor As BorderStyle)
-            CType(T, TextBox).BorderStyle = valor
+            T.BorderStyle = valor
 
         End Set
 
     End Property
     Public Property BackColorTextBox() As Color
         Get
-            Return CType(T, TextBox).BackColor
+            Return T.BackColor
 
         End Get
         Set(valor As Color)
-            CType(T, TextBox).BackColor = valor
+            T.BackColor = valor
 
         End Set
 
     End Property
     Public Property ForeColorTextBox() As Color
         Get
-            Return CType(T, TextBox).ForeColor
+            Return T.ForeColor
 
         End Get
         Set(valor As Color)
-            CType(T, TextBox).ForeColor = valor
+            T.ForeColor = valor
 
         End Set
 
