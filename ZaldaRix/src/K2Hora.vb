@@ -311,7 +311,7 @@ Partial Public Class K2Hora
     End Sub
 
     Private Sub K2Hora_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        If e.KeyValue = 13 And Evento = Eventos.KeyDown Then System.Windows.Forms.SendKeys.Send("{TAB}")
+        If e.KeyCode = System.Windows.Forms.Keys.Enter And Evento = Eventos.KeyDown Then System.Windows.Forms.SendKeys.Send("{TAB}")
     End Sub
 
     Private Sub K2Hora_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp

@@ -49,9 +49,8 @@ Public Class K2TextBox
     End Sub
 
     Private Sub K2TextBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
-        ' KeyValue 13 is Enter. Only the KeyDown mode acts here, so Eventos.Ninguno disables the
-        ' jump in both handlers.
-        If e.KeyValue = 13 And Evento = Eventos.KeyDown Then
+        ' Only the KeyDown mode acts here, so Eventos.Ninguno disables the jump in both handlers.
+        If e.KeyCode = Keys.Enter And Evento = Eventos.KeyDown Then
             SendKeys.Send("{TAB}")
         End If
     End Sub
