@@ -21,7 +21,7 @@ Public Class PrincipalEfectosTests
             Dim Antes As ColorARGB = Color(P, 380, 100)
             Assert.Equal(New ColorARGB(255, 200, 120, 60), Antes)
             Dim Efectos = {("BBrillo", "BZeroBrillo", -40), ("BContraste", "BZeroContraste", -40), ("BColor", "BZeroColor", 60),
-                           ("BMatiz", "BZeroMatiz", 60), ("BGananciaRojos", "BZeroRojos", -60), ("BGananciaVerdes", "BZeoriVerdes", -60),
+                           ("BMatiz", "BZeroMatiz", 60), ("BGananciaRojos", "BZeroRojos", -60), ("BGananciaVerdes", "BZeroVerdes", -60),
                            ("BGananciaAzules", "BZeroAzules", -60)}
             For Each Efecto In Efectos
                 Dim Base As ColorARGB = Color(P, 380, 100)

@@ -51,7 +51,7 @@ Public Class PrincipalMascarasTests
             Assert.True(Actual(P).Pixel(100, 100))
             Pulsa(P, "BDetras")
             Assert.Equal("Cielo", Lista(P).Items(2))
-            Pulsa(P, "BEliminarMacara")
+            Pulsa(P, "BEliminarMascara")
             Assert.Equal(15, Lista(P).Items.Count)
             Assert.DoesNotContain("Cielo", Lista(P).Items.Cast(Of String))
             ' Queda elegido el fondo, que no tiene borde animado.

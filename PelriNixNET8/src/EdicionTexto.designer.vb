@@ -27,7 +27,7 @@ Partial Class EdicionTexto
         Me.CCursiva = New System.Windows.Forms.CheckBox()
         Me.CNegrita = New System.Windows.Forms.CheckBox()
         Me.LabelMTamañoFuente = New System.Windows.Forms.Label()
-        Me.LabelTamañoFuete = New System.Windows.Forms.Label()
+        Me.LabelTamañoFuente = New System.Windows.Forms.Label()
         Me.BTamañoFuente = New System.Windows.Forms.TrackBar()
         Me.T1 = New System.Windows.Forms.TextBox()
         Me.LabelMTexto = New System.Windows.Forms.Label()
@@ -102,16 +102,16 @@ Partial Class EdicionTexto
         Me.LabelMTamañoFuente.Text = "Tamaño Fuente"
         Me.LabelMTamañoFuente.TextAlign = System.Drawing.ContentAlignment.MiddleRight
         '
-        'LabelTamañoFuete
+        'LabelTamañoFuente
         '
-        Me.LabelTamañoFuete.BackColor = System.Drawing.Color.Black
-        Me.LabelTamañoFuete.ForeColor = System.Drawing.Color.White
-        Me.LabelTamañoFuete.Location = New System.Drawing.Point(301, 115)
-        Me.LabelTamañoFuete.Name = "LabelTamañoFuete"
-        Me.LabelTamañoFuete.Size = New System.Drawing.Size(25, 13)
-        Me.LabelTamañoFuete.TabIndex = 33
-        Me.LabelTamañoFuete.Text = "0"
-        Me.LabelTamañoFuete.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        Me.LabelTamañoFuente.BackColor = System.Drawing.Color.Black
+        Me.LabelTamañoFuente.ForeColor = System.Drawing.Color.White
+        Me.LabelTamañoFuente.Location = New System.Drawing.Point(301, 115)
+        Me.LabelTamañoFuente.Name = "LabelTamañoFuente"
+        Me.LabelTamañoFuente.Size = New System.Drawing.Size(25, 13)
+        Me.LabelTamañoFuente.TabIndex = 33
+        Me.LabelTamañoFuente.Text = "0"
+        Me.LabelTamañoFuente.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '
         'BTamañoFuente
         '
@@ -196,7 +196,7 @@ Partial Class EdicionTexto
         Me.Controls.Add(Me.CCursiva)
         Me.Controls.Add(Me.CNegrita)
         Me.Controls.Add(Me.LabelMTamañoFuente)
-        Me.Controls.Add(Me.LabelTamañoFuete)
+        Me.Controls.Add(Me.LabelTamañoFuente)
         Me.Controls.Add(Me.BTamañoFuente)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Name = "EdicionTexto"
@@ -212,7 +212,7 @@ Partial Class EdicionTexto
     Friend WithEvents CCursiva As System.Windows.Forms.CheckBox
     Friend WithEvents CNegrita As System.Windows.Forms.CheckBox
     Friend WithEvents LabelMTamañoFuente As System.Windows.Forms.Label
-    Friend WithEvents LabelTamañoFuete As System.Windows.Forms.Label
+    Friend WithEvents LabelTamañoFuente As System.Windows.Forms.Label
     Friend WithEvents BTamañoFuente As System.Windows.Forms.TrackBar
     Friend WithEvents T1 As System.Windows.Forms.TextBox
     Friend WithEvents LabelMTexto As System.Windows.Forms.Label

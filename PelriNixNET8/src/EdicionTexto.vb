@@ -1,6 +1,6 @@
 Public Class EdicionTexto
 
-    Public Event Cambio(T As Principal.EstructutaTexto)
+    Public Event Cambio(T As Principal.EstructuraTexto)
     Public Event Cierra()
 
     Private Sub EdicionTexto_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
@@ -42,7 +42,7 @@ Public Class EdicionTexto
 
     End Sub
 
-    Public Shadows Sub Show(T As Principal.EstructutaTexto)
+    Public Shadows Sub Show(T As Principal.EstructuraTexto)
 
         Bloquea = True
 
@@ -55,7 +55,7 @@ Public Class EdicionTexto
         Me.CCursiva.Checked = T.Cursiva
         Me.Relleno.SelectedIndex = T.Relleno
         ' Scroll is not raised by setting Value in code, so the label is refreshed here.
-        Me.LabelTamañoFuete.Text = Me.BTamañoFuente.Value
+        Me.LabelTamañoFuente.Text = Me.BTamañoFuente.Value
 
         Bloquea = False
 
@@ -66,7 +66,7 @@ Public Class EdicionTexto
 
     Private Sub Cambios()
         If Not Bloquea Then
-            Dim T As Principal.EstructutaTexto
+            Dim T As Principal.EstructuraTexto
             T.Posicion = Me.Posicion
             T.Texto = Me.T1.Text
             T.Fuente = Me.NombreFuente.SelectedItem
@@ -89,7 +89,7 @@ Public Class EdicionTexto
     End Sub
 
     Private Sub BTamañoFuente_Scroll(sender As Object, e As EventArgs) Handles BTamañoFuente.Scroll
-        Me.LabelTamañoFuete.Text = Me.BTamañoFuente.Value
+        Me.LabelTamañoFuente.Text = Me.BTamañoFuente.Value
         Cambios()
     End Sub
 

@@ -23,7 +23,7 @@ Partial Class Principal
     Friend WithEvents OMascaraManualRestar As RadioButton
     Friend WithEvents OMascaraAutomaticaSumar As RadioButton
     Friend WithEvents OMascaraAutomaticaRestar As RadioButton
-    Friend WithEvents BEliminarMacara As Button
+    Friend WithEvents BEliminarMascara As Button
     Friend WithEvents BAñadirMascara As Button
     Friend WithEvents Mascaras As ComboBox
     Friend WithEvents LabelSinMascara As Label

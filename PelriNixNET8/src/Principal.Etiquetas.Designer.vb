@@ -7,27 +7,27 @@ Partial Class Principal
     Friend WithEvents BZeroColor As Button
     Friend WithEvents BZeroMatiz As Button
     Friend WithEvents BZeroRojos As Button
-    Friend WithEvents BZeoriVerdes As Button
+    Friend WithEvents BZeroVerdes As Button
     Friend WithEvents BZeroAzules As Button
     Friend WithEvents LabelBrillo As Label
     Friend WithEvents LabelContraste As Label
     Friend WithEvents LabelColor As Label
-    Friend WithEvents LabelBoreMascara As Label
+    Friend WithEvents LabelBordeMascara As Label
     Friend WithEvents BordeMascara As ComboBox
     Friend WithEvents LabelRellenoMascara As Label
     Friend WithEvents RellenoMascara As ComboBox
     Friend WithEvents LabelTamañoPincel As Label
-    Friend WithEvents LabelSencibilidadAuto As Label
+    Friend WithEvents LabelSensibilidadAuto As Label
     Friend WithEvents LabelMatiz As Label
     Friend WithEvents BMatiz As TrackBar
     Friend WithEvents BUmbralAmplitudGrises As TrackBar
     Friend WithEvents LabelUmbralAmplitud As Label
-    Friend WithEvents LabelGanacia2 As Label
-    Friend WithEvents LabelGanacia1 As Label
+    Friend WithEvents LabelGanancia2 As Label
+    Friend WithEvents LabelGanancia1 As Label
     Friend WithEvents LabelAzules As Label
     Friend WithEvents LabelVerdes As Label
     Friend WithEvents LabelRojos As Label
-    Friend WithEvents LabelGanacia3 As Label
+    Friend WithEvents LabelGanancia3 As Label
     Friend WithEvents LabelUmbralBrillo As Label
     Friend WithEvents LabelUmbralNivel As Label
     Friend WithEvents SuavizarPixelado As CheckBox

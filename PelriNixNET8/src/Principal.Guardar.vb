@@ -65,7 +65,7 @@ Partial Public Class Principal
         LGStream.WriteByte(CByte(Mover))
         LGStream.WriteByte(CByte(MostrarPincel))
         LGStream.WriteByte(CByte(MostrarMuestra))
-        LGStream.WriteByte(CByte(CrearMarcara))
+        LGStream.WriteByte(CByte(CrearMascara))
         LGStream.WriteByte(CByte(CogerMuestraMascara))
         LGStream.WriteByte(CByte(QuitarPincelMuestra))
         LGStream.WriteByte(CByte(BloqueaSeleccionMascara))
@@ -410,7 +410,7 @@ Partial Public Class Principal
 
     End Sub
 
-    Private Sub ManuCargar_Click(sender As Object, e As EventArgs) Handles MenuCargar.Click
+    Private Sub MenuCargar_Click(sender As Object, e As EventArgs) Handles MenuCargar.Click
         CargaProyecto("")
     End Sub
 

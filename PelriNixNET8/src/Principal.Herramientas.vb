@@ -56,7 +56,7 @@ Partial Public Class Principal
     End Sub
 #End Region
 #Region "Textos"
-    Private Sub FormatoTexto_Cambio(ByVal T As EstructutaTexto) Handles FormatoTexto.Cambio
+    Private Sub FormatoTexto_Cambio(ByVal T As EstructuraTexto) Handles FormatoTexto.Cambio
         Textos(TextoSeleccionado) = T
         PresentaResultado()
     End Sub
@@ -407,7 +407,7 @@ Partial Public Class Principal
         BZeroColor.Enabled = False
         BZeroMatiz.Enabled = False
         BZeroRojos.Enabled = False
-        BZeoriVerdes.Enabled = False
+        BZeroVerdes.Enabled = False
         BZeroAzules.Enabled = False
         RellenoMascara.Enabled = False
         BordeMascara.Enabled = False
@@ -453,7 +453,7 @@ Partial Public Class Principal
         BZeroColor.Enabled = True
         BZeroMatiz.Enabled = True
         BZeroRojos.Enabled = True
-        BZeoriVerdes.Enabled = True
+        BZeroVerdes.Enabled = True
         BZeroAzules.Enabled = True
         RellenoMascara.Enabled = True
         BordeMascara.Enabled = True
@@ -468,7 +468,7 @@ Partial Public Class Principal
         Else
             DesbloqueaEdicionMascara()
         End If
-        BloqueaDesbloqueaAntrasDelante()
+        BloqueaDesbloqueaAtrasDelante()
         PresentaResultado()
     End Sub
     Private Sub BDesbloquearResultado_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BDesbloquearResultado.Click

@@ -23,7 +23,7 @@ Partial Public Class Principal
     ''' <summary>
     ''' Holds the settings for one text item: where it goes, its fill, the string and its font.
     ''' </summary>
-    Public Structure EstructutaTexto
+    Public Structure EstructuraTexto
         Dim Posicion As Point
         Dim Relleno As Byte
         Dim Texto As String
@@ -348,7 +348,7 @@ Partial Public Class Principal
 
         'Cargando Opciones para Generar Codigo
         LabelRellenoMascara.Text = Texto(92)
-        LabelBoreMascara.Text = Texto(93)
+        LabelBordeMascara.Text = Texto(93)
 
         OpcionesCodigo.LabelEtiqueta.Text = Texto(81)
         OpcionesCodigo.GrupoCodigo.Text = Texto(82)
@@ -390,7 +390,7 @@ Partial Public Class Principal
         OMascaraAutomaticaRestar.Text = Texto(54)
 
         BAñadirMascara.Text = Texto(47)
-        BEliminarMacara.Text = Texto(48)
+        BEliminarMascara.Text = Texto(48)
         BDetras.Text = Texto(49)
         BDelante.Text = Texto(50)
 
@@ -407,7 +407,7 @@ Partial Public Class Principal
         LabelMascara.Text = Texto(30)
 
         LabelTamañoPincel.Text = Texto(31)
-        LabelSencibilidadAuto.Text = Texto(32)
+        LabelSensibilidadAuto.Text = Texto(32)
 
         LabelMascaraColor.Text = Texto(33)
         LabelBrillo.Text = Texto(34)
@@ -415,9 +415,9 @@ Partial Public Class Principal
         LabelColor.Text = Texto(36)
         LabelMatiz.Text = Texto(37)
         ' The three gain labels share one string.
-        LabelGanacia1.Text = Texto(38)
-        LabelGanacia2.Text = Texto(38)
-        LabelGanacia3.Text = Texto(38)
+        LabelGanancia1.Text = Texto(38)
+        LabelGanancia2.Text = Texto(38)
+        LabelGanancia3.Text = Texto(38)
         LabelRojos.Text = Texto(39)
         LabelVerdes.Text = Texto(40)
         LabelAzules.Text = Texto(41)

@@ -109,7 +109,7 @@ Partial Public Class Principal
             If MascarasActivas = True And MascaraSeleccionada <> 0 And CogerMuestraMascara = False Then
                 Timer3.Stop()
                 LabelSinMascara.ForeColor = Color.DimGray
-                CrearMarcara = True
+                CrearMascara = True
                 AgregaMascara(e.Location)
                 PresentaMascara(False)
             End If
@@ -162,7 +162,7 @@ Partial Public Class Principal
                 CambiosEnProyecto = True
             End If
             If MascarasActivas = True And MascaraSeleccionada <> 0 Then
-                CrearMarcara = False
+                CrearMascara = False
                 PresentaResultado()
                 GuardaDesacer()
             End If
@@ -225,7 +225,7 @@ Partial Public Class Principal
                 If MascarasActivas = True And CogerMuestraMascara = False Then
                     MostrarPincel = True
                     BTamañoPincel.Focus()
-                    If CrearMarcara = True Then
+                    If CrearMascara = True Then
                         AgregaMascara(e.Location)
                         ProcesaEfectos()
                     End If
@@ -522,7 +522,7 @@ Partial Public Class Principal
         BSensibilidadAutomatico.Enabled = False
         PresentaMuestra()
     End Sub
-    Private Sub OMarcaraManualRestar_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles OMascaraManualRestar.MouseDown
+    Private Sub OMascaraManualRestar_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles OMascaraManualRestar.MouseDown
         GuardaControlesMascara()
         BSensibilidadAutomatico.Enabled = False
         PresentaMuestra()
@@ -551,7 +551,7 @@ Partial Public Class Principal
             ControlesMascara(Posicion, 18) = 70
             ControlesMascara(Posicion, 19) = 3
             CargaControlesMascara()
-            BloqueaEdicionImangen()
+            BloqueaEdicionImagen()
             DesbloqueaEdicionMascara()
             ' The undo count is reset before the first state is stored, so undo cannot go back
             ' past the mask's creation.

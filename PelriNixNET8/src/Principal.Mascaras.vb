@@ -279,7 +279,7 @@ Partial Public Class Principal
         GuardaDesacer()
     End Sub
 
-    Private Sub BZeoriVerdes_Click(sender As Object, e As EventArgs) Handles BZeoriVerdes.Click
+    Private Sub BZeroVerdes_Click(sender As Object, e As EventArgs) Handles BZeroVerdes.Click
         CambiosEnProyecto = True
         BGananciaVerdes.Value = 0
 
@@ -382,7 +382,7 @@ Partial Public Class Principal
         BDetras.Enabled = False
         RellenoMascara.Enabled = True
         BordeMascara.Enabled = False
-        BEliminarMacara.Enabled = False
+        BEliminarMascara.Enabled = False
     End Sub
     Private Sub DesbloqueaEdicionMascara()
         OMascaraAutomaticaSumar.Enabled = True
@@ -397,7 +397,7 @@ Partial Public Class Principal
         BCogerMuestra2.Enabled = True
         RellenoMascara.Enabled = True
         BordeMascara.Enabled = True
-        BEliminarMacara.Enabled = True
+        BEliminarMascara.Enabled = True
     End Sub
     Private Sub DesbloqueaEdicionImagen()
         If MascarasActivas = False Then
@@ -437,7 +437,7 @@ Partial Public Class Principal
         BZeroContraste.Enabled = True
         BZeroColor.Enabled = True
         BZeroMatiz.Enabled = True
-        BZeoriVerdes.Enabled = True
+        BZeroVerdes.Enabled = True
         BZeroRojos.Enabled = True
         BZeroAzules.Enabled = True
         BUmbralBorde.Enabled = True
@@ -448,7 +448,7 @@ Partial Public Class Principal
         BZeroAmpliacion.Enabled = True
 
     End Sub
-    Private Sub BloqueaEdicionImangen()
+    Private Sub BloqueaEdicionImagen()
         BEstirarX.Enabled = False
         BEstirarY.Enabled = False
         BAmpliacion.Enabled = False
@@ -459,7 +459,7 @@ Partial Public Class Principal
 
 
     End Sub
-    Private Sub BloqueaDesbloqueaAntrasDelante()
+    Private Sub BloqueaDesbloqueaAtrasDelante()
         ' Entry 0 is never reordered. Behind is allowed for 2 up to the last entry, and front for
         ' 1 up to the next-to-last. With four entries, behind works for 2 and 3, and front for 1
         ' and 2.
@@ -626,17 +626,17 @@ Partial Public Class Principal
             End If
 
 
-            ' Must be set before CargaControlesMascara and BloqueaDesbloqueaAntrasDelante, because
+            ' Must be set before CargaControlesMascara and BloqueaDesbloqueaAtrasDelante, because
             ' both read MascaraSeleccionada.
             MascaraSeleccionada = Mascaras.SelectedIndex
 
             CargaControlesMascara()
-            BloqueaDesbloqueaAntrasDelante()
+            BloqueaDesbloqueaAtrasDelante()
             PresentaMuestra()
             PresentaResultado()
         End If
     End Sub
-    Private Sub BEliminarMacara_Click(sender As Object, e As EventArgs) Handles BEliminarMacara.Click
+    Private Sub BEliminarMascara_Click(sender As Object, e As EventArgs) Handles BEliminarMascara.Click
         CambiosEnProyecto = True
         If Mascaras.SelectedIndex = -1 Then
             Beep()

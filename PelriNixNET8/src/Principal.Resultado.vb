@@ -111,7 +111,7 @@ Partial Public Class Principal
     ''' <summary>
     ''' El texto en negro sobre blanco, en una imagen de 480x256 alineada con Cuadro2.
     ''' </summary>
-    Private Function DibujaTexto(ByVal T As EstructutaTexto) As Bitmap
+    Private Function DibujaTexto(ByVal T As EstructuraTexto) As Bitmap
         Dim Imagen As New Bitmap(480, 256)
         Dim G As Graphics = Graphics.FromImage(Imagen)
         Dim Estilo As FontStyle = FontStyle.Regular
@@ -372,7 +372,7 @@ Partial Public Class Principal
         Mascaras.SelectedIndex = Seleccionada
         CambioTamañoResultado()
         DesbloqueaEdicionImagen()
-        If MascarasActivas Then BloqueaEdicionImangen()
+        If MascarasActivas Then BloqueaEdicionImagen()
         If ResultadoBloqueado Then BloqueaResultado()
         RutaProyecto = Ruta
         CambiosEnProyecto = False

@@ -21,7 +21,7 @@ Partial Public Class Principal
     Dim MostrarPincel As Boolean = False
     Dim ControlesMascara(15, 22) As Short
     Dim WithEvents FormatoTexto As New EdicionTexto
-    Dim Textos(15) As EstructutaTexto
+    Dim Textos(15) As EstructuraTexto
     Dim MascaraTextos(15) As K2Drawing.Mascara
     Dim ColorLCDPositivo As Color = Color.Black
     Dim ColorLCDNegativo As Color = Color.White

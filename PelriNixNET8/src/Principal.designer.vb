@@ -59,7 +59,7 @@ Partial Class Principal
         Me.OMascaraManualRestar = New RadioButton()
         Me.OMascaraAutomaticaSumar = New RadioButton()
         Me.OMascaraAutomaticaRestar = New RadioButton()
-        Me.BEliminarMacara = New Button()
+        Me.BEliminarMascara = New Button()
         Me.BAñadirMascara = New Button()
         Me.Mascaras = New ComboBox()
         Me.LabelSinMascara = New Label()
@@ -77,27 +77,27 @@ Partial Class Principal
         Me.BZeroColor = New Button()
         Me.BZeroMatiz = New Button()
         Me.BZeroRojos = New Button()
-        Me.BZeoriVerdes = New Button()
+        Me.BZeroVerdes = New Button()
         Me.BZeroAzules = New Button()
         Me.LabelBrillo = New Label()
         Me.LabelContraste = New Label()
         Me.LabelColor = New Label()
-        Me.LabelBoreMascara = New Label()
+        Me.LabelBordeMascara = New Label()
         Me.BordeMascara = New ComboBox()
         Me.LabelRellenoMascara = New Label()
         Me.RellenoMascara = New ComboBox()
         Me.LabelTamañoPincel = New Label()
-        Me.LabelSencibilidadAuto = New Label()
+        Me.LabelSensibilidadAuto = New Label()
         Me.LabelMatiz = New Label()
         Me.BMatiz = New TrackBar()
         Me.BUmbralAmplitudGrises = New TrackBar()
         Me.LabelUmbralAmplitud = New Label()
-        Me.LabelGanacia2 = New Label()
-        Me.LabelGanacia1 = New Label()
+        Me.LabelGanancia2 = New Label()
+        Me.LabelGanancia1 = New Label()
         Me.LabelAzules = New Label()
         Me.LabelVerdes = New Label()
         Me.LabelRojos = New Label()
-        Me.LabelGanacia3 = New Label()
+        Me.LabelGanancia3 = New Label()
         Me.LabelUmbralBrillo = New Label()
         Me.LabelUmbralNivel = New Label()
         Me.SuavizarPixelado = New CheckBox()
@@ -610,16 +610,16 @@ Partial Class Principal
         Me.OMascaraAutomaticaRestar.TextAlign = ContentAlignment.MiddleCenter
         Me.OMascaraAutomaticaRestar.UseVisualStyleBackColor = False
         '
-        'BEliminarMacara
+        'BEliminarMascara
         '
-        Me.BEliminarMacara.Enabled = False
-        Me.BEliminarMacara.ForeColor = Color.Black
-        Me.BEliminarMacara.Location = New Point(261, 348)
-        Me.BEliminarMacara.Name = "BEliminarMacara"
-        Me.BEliminarMacara.Size = New Size(74, 27)
-        Me.BEliminarMacara.TabIndex = 5
-        Me.BEliminarMacara.Text = "Eliminar"
-        Me.BEliminarMacara.UseVisualStyleBackColor = True
+        Me.BEliminarMascara.Enabled = False
+        Me.BEliminarMascara.ForeColor = Color.Black
+        Me.BEliminarMascara.Location = New Point(261, 348)
+        Me.BEliminarMascara.Name = "BEliminarMascara"
+        Me.BEliminarMascara.Size = New Size(74, 27)
+        Me.BEliminarMascara.TabIndex = 5
+        Me.BEliminarMascara.Text = "Eliminar"
+        Me.BEliminarMascara.UseVisualStyleBackColor = True
         '
         'BAñadirMascara
         '
@@ -808,16 +808,16 @@ Partial Class Principal
         Me.BZeroRojos.Text = "> 0 <"
         Me.BZeroRojos.UseVisualStyleBackColor = True
         '
-        'BZeoriVerdes
+        'BZeroVerdes
         '
-        Me.BZeoriVerdes.Font = New Font("Microsoft Sans Serif", 5.0!, FontStyle.Regular, GraphicsUnit.Point, CByte(0))
-        Me.BZeoriVerdes.ForeColor = Color.Black
-        Me.BZeoriVerdes.Location = New Point(898, 644)
-        Me.BZeoriVerdes.Name = "BZeoriVerdes"
-        Me.BZeoriVerdes.Size = New Size(45, 20)
-        Me.BZeoriVerdes.TabIndex = 44
-        Me.BZeoriVerdes.Text = "> 0 <"
-        Me.BZeoriVerdes.UseVisualStyleBackColor = True
+        Me.BZeroVerdes.Font = New Font("Microsoft Sans Serif", 5.0!, FontStyle.Regular, GraphicsUnit.Point, CByte(0))
+        Me.BZeroVerdes.ForeColor = Color.Black
+        Me.BZeroVerdes.Location = New Point(898, 644)
+        Me.BZeroVerdes.Name = "BZeroVerdes"
+        Me.BZeroVerdes.Size = New Size(45, 20)
+        Me.BZeroVerdes.TabIndex = 44
+        Me.BZeroVerdes.Text = "> 0 <"
+        Me.BZeroVerdes.UseVisualStyleBackColor = True
         '
         'BZeroAzules
         '
@@ -860,14 +860,14 @@ Partial Class Principal
         Me.LabelColor.Text = "Color"
         Me.LabelColor.TextAlign = ContentAlignment.MiddleCenter
         '
-        'LabelBoreMascara
+        'LabelBordeMascara
         '
-        Me.LabelBoreMascara.AutoSize = True
-        Me.LabelBoreMascara.Location = New Point(115, 616)
-        Me.LabelBoreMascara.Name = "LabelBoreMascara"
-        Me.LabelBoreMascara.Size = New Size(104, 15)
-        Me.LabelBoreMascara.TabIndex = 103
-        Me.LabelBoreMascara.Text = "Borde de mascara:"
+        Me.LabelBordeMascara.AutoSize = True
+        Me.LabelBordeMascara.Location = New Point(115, 616)
+        Me.LabelBordeMascara.Name = "LabelBordeMascara"
+        Me.LabelBordeMascara.Size = New Size(104, 15)
+        Me.LabelBordeMascara.TabIndex = 103
+        Me.LabelBordeMascara.Text = "Borde de mascara:"
         '
         'BordeMascara
         '
@@ -914,15 +914,15 @@ Partial Class Principal
         Me.LabelTamañoPincel.Text = "Tamaño Pincel"
         Me.LabelTamañoPincel.TextAlign = ContentAlignment.MiddleCenter
         '
-        'LabelSencibilidadAuto
+        'LabelSensibilidadAuto
         '
-        Me.LabelSencibilidadAuto.Font = New Font("Microsoft Sans Serif", 7.0!, FontStyle.Regular, GraphicsUnit.Point, CByte(0))
-        Me.LabelSencibilidadAuto.Location = New Point(441, 337)
-        Me.LabelSencibilidadAuto.Name = "LabelSencibilidadAuto"
-        Me.LabelSencibilidadAuto.Size = New Size(63, 30)
-        Me.LabelSencibilidadAuto.TabIndex = 107
-        Me.LabelSencibilidadAuto.Text = "Sensibilidad Automático"
-        Me.LabelSencibilidadAuto.TextAlign = ContentAlignment.MiddleCenter
+        Me.LabelSensibilidadAuto.Font = New Font("Microsoft Sans Serif", 7.0!, FontStyle.Regular, GraphicsUnit.Point, CByte(0))
+        Me.LabelSensibilidadAuto.Location = New Point(441, 337)
+        Me.LabelSensibilidadAuto.Name = "LabelSensibilidadAuto"
+        Me.LabelSensibilidadAuto.Size = New Size(63, 30)
+        Me.LabelSensibilidadAuto.TabIndex = 107
+        Me.LabelSensibilidadAuto.Text = "Sensibilidad Automático"
+        Me.LabelSensibilidadAuto.TextAlign = ContentAlignment.MiddleCenter
         '
         'LabelMatiz
         '
@@ -969,25 +969,25 @@ Partial Class Principal
         Me.LabelUmbralAmplitud.Text = "Amplitud"
         Me.LabelUmbralAmplitud.TextAlign = ContentAlignment.BottomCenter
         '
-        'LabelGanacia2
+        'LabelGanancia2
         '
-        Me.LabelGanacia2.Font = New Font("Microsoft Sans Serif", 7.0!, FontStyle.Regular, GraphicsUnit.Point, CByte(0))
-        Me.LabelGanacia2.Location = New Point(892, 335)
-        Me.LabelGanacia2.Name = "LabelGanacia2"
-        Me.LabelGanacia2.Size = New Size(55, 13)
-        Me.LabelGanacia2.TabIndex = 118
-        Me.LabelGanacia2.Text = "Ganancia"
-        Me.LabelGanacia2.TextAlign = ContentAlignment.MiddleCenter
+        Me.LabelGanancia2.Font = New Font("Microsoft Sans Serif", 7.0!, FontStyle.Regular, GraphicsUnit.Point, CByte(0))
+        Me.LabelGanancia2.Location = New Point(892, 335)
+        Me.LabelGanancia2.Name = "LabelGanancia2"
+        Me.LabelGanancia2.Size = New Size(55, 13)
+        Me.LabelGanancia2.TabIndex = 118
+        Me.LabelGanancia2.Text = "Ganancia"
+        Me.LabelGanancia2.TextAlign = ContentAlignment.MiddleCenter
         '
-        'LabelGanacia1
+        'LabelGanancia1
         '
-        Me.LabelGanacia1.Font = New Font("Microsoft Sans Serif", 7.0!, FontStyle.Regular, GraphicsUnit.Point, CByte(0))
-        Me.LabelGanacia1.Location = New Point(841, 335)
-        Me.LabelGanacia1.Name = "LabelGanacia1"
-        Me.LabelGanacia1.Size = New Size(55, 13)
-        Me.LabelGanacia1.TabIndex = 119
-        Me.LabelGanacia1.Text = "Ganancia"
-        Me.LabelGanacia1.TextAlign = ContentAlignment.MiddleCenter
+        Me.LabelGanancia1.Font = New Font("Microsoft Sans Serif", 7.0!, FontStyle.Regular, GraphicsUnit.Point, CByte(0))
+        Me.LabelGanancia1.Location = New Point(841, 335)
+        Me.LabelGanancia1.Name = "LabelGanancia1"
+        Me.LabelGanancia1.Size = New Size(55, 13)
+        Me.LabelGanancia1.TabIndex = 119
+        Me.LabelGanancia1.Text = "Ganancia"
+        Me.LabelGanancia1.TextAlign = ContentAlignment.MiddleCenter
         '
         'LabelAzules
         '
@@ -1022,15 +1022,15 @@ Partial Class Principal
         Me.LabelRojos.Text = "Rojos"
         Me.LabelRojos.TextAlign = ContentAlignment.BottomCenter
         '
-        'LabelGanacia3
+        'LabelGanancia3
         '
-        Me.LabelGanacia3.Font = New Font("Microsoft Sans Serif", 7.0!, FontStyle.Regular, GraphicsUnit.Point, CByte(0))
-        Me.LabelGanacia3.Location = New Point(943, 335)
-        Me.LabelGanacia3.Name = "LabelGanacia3"
-        Me.LabelGanacia3.Size = New Size(55, 13)
-        Me.LabelGanacia3.TabIndex = 123
-        Me.LabelGanacia3.Text = "Ganancia"
-        Me.LabelGanacia3.TextAlign = ContentAlignment.MiddleCenter
+        Me.LabelGanancia3.Font = New Font("Microsoft Sans Serif", 7.0!, FontStyle.Regular, GraphicsUnit.Point, CByte(0))
+        Me.LabelGanancia3.Location = New Point(943, 335)
+        Me.LabelGanancia3.Name = "LabelGanancia3"
+        Me.LabelGanancia3.Size = New Size(55, 13)
+        Me.LabelGanancia3.TabIndex = 123
+        Me.LabelGanancia3.Text = "Ganancia"
+        Me.LabelGanancia3.TextAlign = ContentAlignment.MiddleCenter
         '
         'LabelUmbralBrillo
         '
@@ -1419,7 +1419,7 @@ Partial Class Principal
         Me.ClientSize = New Size(1184, 671)
         Me.Controls.Add(Me.LabelContraste)
         Me.Controls.Add(Me.LabelMascaraColor)
-        Me.Controls.Add(Me.LabelSencibilidadAuto)
+        Me.Controls.Add(Me.LabelSensibilidadAuto)
         Me.Controls.Add(Me.BZeroRotacion)
         Me.Controls.Add(Me.LabelRotar)
         Me.Controls.Add(Me.BRotar)
@@ -1452,12 +1452,12 @@ Partial Class Principal
         Me.Controls.Add(Me.SuavizarPixelado)
         Me.Controls.Add(Me.LabelUmbralNivel)
         Me.Controls.Add(Me.LabelUmbralBrillo)
-        Me.Controls.Add(Me.LabelGanacia3)
+        Me.Controls.Add(Me.LabelGanancia3)
         Me.Controls.Add(Me.LabelAzules)
         Me.Controls.Add(Me.LabelVerdes)
         Me.Controls.Add(Me.LabelRojos)
-        Me.Controls.Add(Me.LabelGanacia1)
-        Me.Controls.Add(Me.LabelGanacia2)
+        Me.Controls.Add(Me.LabelGanancia1)
+        Me.Controls.Add(Me.LabelGanancia2)
         Me.Controls.Add(Me.LabelUmbralAmplitud)
         Me.Controls.Add(Me.BZeroMatiz)
         Me.Controls.Add(Me.BUmbralAmplitudGrises)
@@ -1465,12 +1465,12 @@ Partial Class Principal
         Me.Controls.Add(Me.BMatiz)
         Me.Controls.Add(Me.LabelRellenoMascara)
         Me.Controls.Add(Me.RellenoMascara)
-        Me.Controls.Add(Me.LabelBoreMascara)
+        Me.Controls.Add(Me.LabelBordeMascara)
         Me.Controls.Add(Me.BordeMascara)
         Me.Controls.Add(Me.LabelColor)
         Me.Controls.Add(Me.LabelBrillo)
         Me.Controls.Add(Me.BZeroAzules)
-        Me.Controls.Add(Me.BZeoriVerdes)
+        Me.Controls.Add(Me.BZeroVerdes)
         Me.Controls.Add(Me.BZeroRojos)
         Me.Controls.Add(Me.BZeroColor)
         Me.Controls.Add(Me.BZeroContraste)
@@ -1485,7 +1485,7 @@ Partial Class Principal
         Me.Controls.Add(Me.BBajar)
         Me.Controls.Add(Me.BSubir)
         Me.Controls.Add(Me.LabelSinMascara)
-        Me.Controls.Add(Me.BEliminarMacara)
+        Me.Controls.Add(Me.BEliminarMascara)
         Me.Controls.Add(Me.OMascaraAutomaticaRestar)
         Me.Controls.Add(Me.OMascaraAutomaticaSumar)
         Me.Controls.Add(Me.OMascaraManualRestar)

@@ -22,7 +22,7 @@ Partial Public Class Principal
     Private Ampliacion As Single
     Private AmpliacionMaxima As Single 'Estima el máximo tamaño en el que se pude crear el proyecto
     Private MostrarMuestra As Boolean
-    Private CrearMarcara As Boolean
+    Private CrearMascara As Boolean
     Private MascaraSeleccionada As Integer
     Private MascarasActivas As Boolean
     Private PosicionPincel As Point
