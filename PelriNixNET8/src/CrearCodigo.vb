@@ -13,14 +13,14 @@ Public Class CrearCodigo
         RaiseEvent Crear()
     End Sub
 
-    Private Sub BarridoByteContinuo_CheckedChanged(sender As Object, e As EventArgs) Handles Controlador6963.CheckedChanged
+    Private Sub Controlador6963_CheckedChanged(sender As Object, e As EventArgs) Handles Controlador6963.CheckedChanged
         GrupoSize.Enabled = True
     End Sub
 
     ''' <summary>
     ''' Also fires on uncheck, forcing 8 x 8; the T6963 handler then re-enables the size group.
     ''' </summary>
-    Private Sub BarridoByteBloque_CheckedChanged(sender As Object, e As EventArgs) Handles ControladorKS0108.CheckedChanged
+    Private Sub ControladorKS0108_CheckedChanged(sender As Object, e As EventArgs) Handles ControladorKS0108.CheckedChanged
         LCD8x8.Checked = True
         GrupoSize.Enabled = False
     End Sub

@@ -103,7 +103,7 @@ Partial Public Class Principal
             FormatoTexto.Show(Textos(TextoSeleccionado))
         End If
     End Sub
-    Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
+    Private Sub Principal_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown
         If ResultadoBloqueado = False Then
             ' Mask 0 is the base area and is never painted by hand.
             If MascarasActivas = True And MascaraSeleccionada <> 0 And CogerMuestraMascara = False Then
@@ -138,7 +138,7 @@ Partial Public Class Principal
             PosicionInicialRaton = e.Location
         End If
     End Sub
-    Private Sub Form1_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
+    Private Sub Principal_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseUp
         MoverTexto = False
         If NuevoTexto = True Then
             ' Texts are numbered from 1, so index 0 is never used for a text.
@@ -168,7 +168,7 @@ Partial Public Class Principal
             End If
         End If
     End Sub
-    Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
+    Private Sub Principal_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove
         Dim X, Y As Integer
         Dim PosicionRaton As Point
         If ResultadoBloqueado = False Then
@@ -430,7 +430,7 @@ Partial Public Class Principal
             CambiosEnProyecto = False
         End If
     End Sub
-    Private Sub BCentraAmpliacion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BZeroAmpliacion.Click
+    Private Sub BZeroAmpliacion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BZeroAmpliacion.Click
         CambiosEnProyecto = True
         BAmpliacion.Value = 304
         Amplia()
@@ -452,7 +452,7 @@ Partial Public Class Principal
                                ControlesMascara(M, 5), ControlesMascara(M, 6), ControlesMascara(M, 7))
         Next
     End Sub
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Principal_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Sixteen masks: mask 0 is the base, and 1 to 15 can be added. The same slots are used for
         ' text masks.
         For I As Integer = 0 To 15

@@ -340,13 +340,13 @@ Partial Public Class Principal
         PresentaResultado()
         GuardaDesacer()
     End Sub
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles BAumentarGrosor.Click
+    Private Sub BAumentarGrosor_Click(sender As Object, e As EventArgs) Handles BAumentarGrosor.Click
         CambiosEnProyecto = True
         Mascara(MascaraSeleccionada).AumentaGrosorMascara
         PresentaResultado()
         GuardaDesacer()
     End Sub
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles BDisminuirGrosor.Click
+    Private Sub BDisminuirGrosor_Click(sender As Object, e As EventArgs) Handles BDisminuirGrosor.Click
         CambiosEnProyecto = True
         Mascara(MascaraSeleccionada).DisminuyeGrosorMascara
         PresentaResultado()
@@ -360,7 +360,7 @@ Partial Public Class Principal
         PresentaResultado()
         GuardaDesacer()
     End Sub
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles BInvertirMascara.Click
+    Private Sub BInvertirMascara_Click(sender As Object, e As EventArgs) Handles BInvertirMascara.Click
         CambiosEnProyecto = True
         Mascara(MascaraSeleccionada).InivierteMascara(Mascara(0))
         PresentaResultado()
@@ -574,7 +574,7 @@ Partial Public Class Principal
     Private Sub BSensibilidadMuestra_MouseUp(sender As Object, e As MouseEventArgs) Handles BSensibilidadMuestra.MouseUp
         GuardaDesacer()
     End Sub
-    Private Sub BSensibilidad2_Scroll(sender As Object, e As EventArgs) Handles BSensibilidadMuestra.Scroll
+    Private Sub BSensibilidadMuestra_Scroll(sender As Object, e As EventArgs) Handles BSensibilidadMuestra.Scroll
         CambiosEnProyecto = True
         GuardaControlesMascara()
 
@@ -726,7 +726,7 @@ Partial Public Class Principal
     ''' With masks active, the arrows move the selected mask and repeat while held. Without masks,
     ''' one press shifts the picture origin by Ampliacion and does not repeat.
     ''' </summary>
-    Private Sub BSubir_Click(sender As Object, e As EventArgs) Handles BSubir.MouseDown
+    Private Sub BSubir_MouseDown(sender As Object, e As EventArgs) Handles BSubir.MouseDown
 
         If MascarasActivas Then
             UltimoMovimientoMascara = Movimientos.Arriba
@@ -740,7 +740,7 @@ Partial Public Class Principal
             ProcesaEfectos()
         End If
     End Sub
-    Private Sub BBajar_Click(sender As Object, e As EventArgs) Handles BBajar.MouseDown
+    Private Sub BBajar_MouseDown(sender As Object, e As EventArgs) Handles BBajar.MouseDown
         If MascarasActivas Then
             UltimoMovimientoMascara = Movimientos.Abajo
             MueveMascara()
@@ -752,7 +752,7 @@ Partial Public Class Principal
 
         End If
     End Sub
-    Private Sub BDerecha_Click(sender As Object, e As EventArgs) Handles BDerecha.MouseDown
+    Private Sub BDerecha_MouseDown(sender As Object, e As EventArgs) Handles BDerecha.MouseDown
         If MascarasActivas Then
             UltimoMovimientoMascara = Movimientos.Derecha
             MueveMascara()
@@ -764,7 +764,7 @@ Partial Public Class Principal
 
         End If
     End Sub
-    Private Sub BIzquierda_Click(sender As Object, e As EventArgs) Handles BIzquierda.MouseDown
+    Private Sub BIzquierda_MouseDown(sender As Object, e As EventArgs) Handles BIzquierda.MouseDown
         If MascarasActivas Then
             UltimoMovimientoMascara = Movimientos.Izquierda
             MueveMascara()
