@@ -15,7 +15,7 @@ Public Class FormularioResultado
     Dim Pintura As Boolean = True
 
     'Pincel
-    Dim UX, UY, XXX, YYY As Integer
+    Dim UltimaX, UltimaY, CeldaX, CeldaY As Integer
     ''' <summary>
     ''' Row R holds the ring of radius 0.6*R, and entry 0 of every row stays (0,0), so the brush
     ''' always covers its centre cell.
@@ -85,13 +85,13 @@ Public Class FormularioResultado
 
         Graphi.Clear(Color.FromArgb(235, 235, 235))
 
-        Dim SN As Boolean
+        Dim EnPincel As Boolean
         Dim Brocha As Brush
 
-        Dim XMayor As Integer = XXX + 6
-        Dim XMenor As Integer = XXX - 6
-        Dim YMayor As Integer = YYY + 6
-        Dim YMenor As Integer = YYY - 6
+        Dim XMayor As Integer = CeldaX + 6
+        Dim XMenor As Integer = CeldaX - 6
+        Dim YMayor As Integer = CeldaY + 6
+        Dim YMenor As Integer = CeldaY - 6
 
         For Y = 0 To YY
             For X = 0 To XX
@@ -100,20 +100,20 @@ Public Class FormularioResultado
                 TX = X * 5
                 TY = Y * 5
 
-                SN = False
+                EnPincel = False
                 If Not (X > XMayor Or X < XMenor Or Y > YMayor Or Y < YMenor) Then
                     ' A brush of size N is the union of rings 0 to N, which gives a filled disc.
-                    For OT = 0 To TamañoPincel
-                        For EC = 0 To 50
-                            If XXX + Pincel(OT, EC).X = X And YYY + Pincel(OT, EC).Y = Y Then
-                                SN = True
+                    For Anillo = 0 To TamañoPincel
+                        For Punto = 0 To 50
+                            If CeldaX + Pincel(Anillo, Punto).X = X And CeldaY + Pincel(Anillo, Punto).Y = Y Then
+                                EnPincel = True
                                 Exit For
                             End If
                         Next
                     Next
                 End If
 
-                If SN Then
+                If EnPincel Then
                     If Imagen.Pixel(X, Y) Then
                         Brocha = Brushes.DarkGoldenrod
                     Else
@@ -145,26 +145,26 @@ Public Class FormularioResultado
         e.Cancel = True
         Me.Hide()
 
-        Dim Reultado As New ZaldaRix.K2Drawing.Mascara(480, 256)
+        Dim Resultado As New ZaldaRix.K2Drawing.Mascara(480, 256)
 
         For Y = 0 To YY
             For X = 0 To XX
-                Reultado.Pixel(X * 2, Y * 2) = Imagen.Pixel(X, Y)
+                Resultado.Pixel(X * 2, Y * 2) = Imagen.Pixel(X, Y)
             Next
         Next
 
-        RaiseEvent Finalizado(Reultado)
+        RaiseEvent Finalizado(Resultado)
     End Sub
 
     Private Sub FormularioResultado_MouseDown(sender As Object, e As MouseEventArgs) Handles Me.MouseDown
         Pintar = True
         ' A press starts a new stroke, so its first cell is painted even where the last one ended.
-        UX = Integer.MinValue
+        UltimaX = Integer.MinValue
 
         ' Cells sit 5 pixels apart; the offset of 2 and the rounding map every pixel of a cell to
         ' its index.
-        XXX = (e.X - Posicion.X - 2) / 5
-        YYY = (e.Y - Posicion.Y - 2) / 5
+        CeldaX = (e.X - Posicion.X - 2) / 5
+        CeldaY = (e.Y - Posicion.Y - 2) / 5
 
         If e.Button = MouseButtons.Left Then
             Call Pinta()
@@ -174,8 +174,8 @@ Public Class FormularioResultado
     End Sub
 
     Private Sub FormularioResultado_MouseMove(sender As Object, e As MouseEventArgs) Handles Me.MouseMove
-        XXX = (e.X - Posicion.X - 2) / 5
-        YYY = (e.Y - Posicion.Y - 2) / 5
+        CeldaX = (e.X - Posicion.X - 2) / 5
+        CeldaY = (e.Y - Posicion.Y - 2) / 5
 
         Call Pinta()
 
@@ -190,15 +190,15 @@ Public Class FormularioResultado
     End Sub
     Private Sub Pinta()
         ' Moving within the same cell does not repaint it.
-        If XXX = UX And YYY = UY Then Exit Sub
+        If CeldaX = UltimaX And CeldaY = UltimaY Then Exit Sub
         If Not Pintar Then Exit Sub
 
         ' The largest ring has radius 6, so a box of 6 cells around the centre holds every brush
         ' point.
-        Dim XMayor As Integer = XXX + 6
-        Dim XMenor As Integer = XXX - 6
-        Dim YMayor As Integer = YYY + 6
-        Dim YMenor As Integer = YYY - 6
+        Dim XMayor As Integer = CeldaX + 6
+        Dim XMenor As Integer = CeldaX - 6
+        Dim YMayor As Integer = CeldaY + 6
+        Dim YMenor As Integer = CeldaY - 6
 
         ' The box is clamped so that Pixel is never addressed outside 0..XX and 0..YY.
         If XMayor > XX Then XMayor = XX
@@ -208,9 +208,9 @@ Public Class FormularioResultado
 
         For YV = YMenor To YMayor
             For XV = XMenor To XMayor
-                For OT = 0 To TamañoPincel
-                    For EC = 0 To 50
-                        If XXX + Pincel(OT, EC).X = XV And YYY + Pincel(OT, EC).Y = YV Then
+                For Anillo = 0 To TamañoPincel
+                    For Punto = 0 To 50
+                        If CeldaX + Pincel(Anillo, Punto).X = XV And CeldaY + Pincel(Anillo, Punto).Y = YV Then
                             If Imagen.Pixel(XV, YV) <> Pintura Then Pintado = True
                             Imagen.Pixel(XV, YV) = Pintura
                             Exit For
@@ -220,8 +220,8 @@ Public Class FormularioResultado
             Next
         Next
 
-        UX = XXX
-        UY = YYY
+        UltimaX = CeldaX
+        UltimaY = CeldaY
     End Sub
 
     Private Sub FormularioResultado_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
@@ -229,20 +229,20 @@ Public Class FormularioResultado
     End Sub
 
     Private Sub FormularioResultado_Load(sender As Object, e As EventArgs) Handles Me.Load
-        Dim AC, AZ, ET As Integer
-        Dim AR As Single
+        Dim PuntoX, PuntoY, Punto As Integer
+        Dim Radio As Single
 
         ' Each ring samples one point per degree and stores it only when it differs from the last
         ' one stored, so a row holds no consecutive duplicate points.
-        For RD = 1 To 10
-            ET = 0
-            AR += 0.6
-            For Gr = 0 To 380
-                AC = Math.Cos(Gr * Math.PI / 180) * AR
-                AZ = Math.Sin(Gr * Math.PI / 180) * AR
-                If Pincel(RD, ET).X <> AC Or Pincel(RD, ET).Y <> AZ Then
-                    ET += 1
-                    Pincel(RD, ET) = New System.Drawing.Point(AC, AZ)
+        For Anillo = 1 To 10
+            Punto = 0
+            Radio += 0.6
+            For Grados = 0 To 380
+                PuntoX = Math.Cos(Grados * Math.PI / 180) * Radio
+                PuntoY = Math.Sin(Grados * Math.PI / 180) * Radio
+                If Pincel(Anillo, Punto).X <> PuntoX Or Pincel(Anillo, Punto).Y <> PuntoY Then
+                    Punto += 1
+                    Pincel(Anillo, Punto) = New System.Drawing.Point(PuntoX, PuntoY)
                 End If
             Next
         Next

@@ -220,23 +220,23 @@ Partial Public Class Principal
         Dim ColorPixel As ColorArgb
         Dim Oro As New ColorArgb(System.Drawing.Color.Gold)
         Dim Gris As New ColorArgb(System.Drawing.Color.DimGray)
-        Dim Nileft As Integer
-        Dim NiRight As Integer
-        Nileft = CInt(BUmbralNivelGrises.Value * 2.05 - BUmbralAmplitudGrises.Value)
-        NiRight = CInt(BUmbralNivelGrises.Value * 2.05 + BUmbralAmplitudGrises.Value)
+        Dim NivelInferior As Integer
+        Dim NivelSuperior As Integer
+        NivelInferior = CInt(BUmbralNivelGrises.Value * 2.05 - BUmbralAmplitudGrises.Value)
+        NivelSuperior = CInt(BUmbralNivelGrises.Value * 2.05 + BUmbralAmplitudGrises.Value)
 
         ' Clamped to 0..255 so the band stays inside the bar.
-        If Nileft < 0 Then Nileft = 0
-        If NiRight < 0 Then NiRight = 0
-        If Nileft > 255 Then Nileft = 255
-        If NiRight > 255 Then NiRight = 255
+        If NivelInferior < 0 Then NivelInferior = 0
+        If NivelSuperior < 0 Then NivelSuperior = 0
+        If NivelInferior > 255 Then NivelInferior = 255
+        If NivelSuperior > 255 Then NivelSuperior = 255
 
         Dim Yinicio As Integer
         Dim YFin As Integer
         ' Grey levels map to rows at 1.04 pixels per level: 255 is row 0 and 0 is row 265. For 185
         ' to 225 the rows are 73 and 31.
-        Yinicio = CInt((255 - Nileft) * 1.04)
-        YFin = CInt((255 - NiRight) * 1.04)
+        Yinicio = CInt((255 - NivelInferior) * 1.04)
+        YFin = CInt((255 - NivelSuperior) * 1.04)
 
         Dim Gris2 As Integer
         ' YFin is the smaller row because a higher level sits higher in the bar.

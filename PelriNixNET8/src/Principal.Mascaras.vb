@@ -164,24 +164,24 @@ Partial Public Class Principal
         Dim i As Integer, j As Integer
         ' The brush diameter is stored in column 16, so half of it is the radius. A size of 20
         ' gives a radius of 10.
-        Dim colorpincel As Integer = ControlesMascara(MascaraSeleccionada, 16) / 2
-        Dim earis As Integer = PosicionPincel.X, efaris As Integer = PosicionPincel.Y
-        ' Offsets are stored as i + 25 - earis, so the brush radius must stay at or below 25 to
+        Dim RadioPincel As Integer = ControlesMascara(MascaraSeleccionada, 16) / 2
+        Dim PincelX As Integer = PosicionPincel.X, PincelY As Integer = PosicionPincel.Y
+        ' Offsets are stored as i + 25 - PincelX, so the brush radius must stay at or below 25 to
         ' map into 0..50. Radius 25 maps -25..25 onto 0..50.
         Dim redondo(50, 50) As Boolean
         Dim R As Integer, G As Integer, B As Integer
         Dim color1 As ColorARGB
         If MostrarPincel Then
-            For d = 0 To colorpincel
+            For d = 0 To RadioPincel
                 For ang = 0 To 360
 
-                    i = earis + Math.Cos(ang * 3.141592653589793 / 180) * d
-                    j = efaris + Math.Sin(ang * 3.141592653589793 / 180) * d
+                    i = PincelX + Math.Cos(ang * Math.PI / 180) * d
+                    j = PincelY + Math.Sin(ang * Math.PI / 180) * d
                     If i >= 0 And i <= 479 And j >= 0 And j <= 255 Then
                         ' Small radii revisit the same pixel at many angles. The flag stops a
                         ' pixel from being tinted twice. Only pixels inside Mascara(0) are tinted.
-                        If Mascara(0).Pixel(i, j) And Not redondo(i + 25 - earis, j + 25 - efaris) Then
-                            redondo(i + 25 - earis, j + 25 - efaris) = True
+                        If Mascara(0).Pixel(i, j) And Not redondo(i + 25 - PincelX, j + 25 - PincelY) Then
+                            redondo(i + 25 - PincelX, j + 25 - PincelY) = True
                             color1 = Resultado.Pixel(i, j)
 
                             ' Averages each pixel with (255, 215, 0). Integer assignment rounds
@@ -199,7 +199,7 @@ Partial Public Class Principal
         If MostrarMuestra Then
             ' The sample is read 8 pixels up and left of the pointer, and the ring below is
             ' centred on that same point.
-            color1 = Mapa.Pixel(earis - 8, efaris - 8)
+            color1 = Mapa.Pixel(PincelX - 8, PincelY - 8)
 
             ' While sampling is armed, every redraw overwrites the stored sample colour and saves
             ' it into the mask's controls.
@@ -208,27 +208,27 @@ Partial Public Class Principal
                 GuardaControlesMascara()
             End If
 
-            Dim colorpincel1 As Integer, ang1 As Integer
+            Dim AnchoMarca As Integer, ang1 As Integer
             ' Radii 12 to 19 are filled with the sample colour, apart from gold ticks at 0, 90,
             ' 180 and 270 degrees. Radius 20 is a solid gold outline.
             For d = 12 To 20
                 ' The tick half-width grows with the radius, from 2 at d = 12 to 10 at d = 20, so
                 ' each tick widens outward.
-                colorpincel1 = d - 10
+                AnchoMarca = d - 10
                 For ang = 0 To 360
 
-                    i = earis - 8 + Math.Cos(ang * 3.141592653589793 / 180) * (d)
-                    j = efaris - 8 + Math.Sin(ang * 3.141592653589793 / 180) * (d)
+                    i = PincelX - 8 + Math.Cos(ang * Math.PI / 180) * (d)
+                    j = PincelY - 8 + Math.Sin(ang * Math.PI / 180) * (d)
                     ' Snaps the angle down to a multiple of 3, so 89 becomes 87 and the tick edges
                     ' come out even.
                     ang1 = 3 * Int(ang / 3)
 
                     If i >= 0 And i <= 479 And j >= 0 And j <= 255 Then
                         If ((d = 20) Or
-                       ((ang1 > 360 - colorpincel1 Or ang1 < colorpincel1)) Or
-                       ((ang1 > 90 - colorpincel1 And ang1 < 90 + colorpincel1)) Or
-                       ((ang1 > 180 - colorpincel1 And ang1 < 180 + colorpincel1)) Or
-                       ((ang1 > 270 - colorpincel1 And ang1 < 270 + colorpincel1))) Then
+                       ((ang1 > 360 - AnchoMarca Or ang1 < AnchoMarca)) Or
+                       ((ang1 > 90 - AnchoMarca And ang1 < 90 + AnchoMarca)) Or
+                       ((ang1 > 180 - AnchoMarca And ang1 < 180 + AnchoMarca)) Or
+                       ((ang1 > 270 - AnchoMarca And ang1 < 270 + AnchoMarca))) Then
                             Resultado.Pixel(i, j) = New ColorARGB(Color.Gold)
                         Else
                             Resultado.Pixel(i, j) = color1
