@@ -23,28 +23,28 @@ Public Class FormularioResultado
     Dim Pincel(10, 55) As System.Drawing.Point
     Dim TamañoPincel As Integer
 
-    'Desacer
-    Dim MascaraDesacer(15) As ZaldaRix.K2Drawing.Mascara
-    Dim NumeroDesacer As Int16
+    'Deshacer
+    Dim MascaraDeshacer(15) As ZaldaRix.K2Drawing.Mascara
+    Dim NumeroDeshacer As Int16
 
-    Sub GuardaDesacer()
-        NumeroDesacer += 1
+    Sub GuardaDeshacer()
+        NumeroDeshacer += 1
         ' Once 15 strokes are stored, the oldest slot is dropped.
-        If NumeroDesacer > 15 Then
-            NumeroDesacer = 15
+        If NumeroDeshacer > 15 Then
+            NumeroDeshacer = 15
             For XD = 0 To 14
-                MascaraDesacer(XD) = MascaraDesacer(XD + 1)
+                MascaraDeshacer(XD) = MascaraDeshacer(XD + 1)
             Next
         End If
-        MascaraDesacer(NumeroDesacer) = New ZaldaRix.K2Drawing.Mascara(Imagen)
+        MascaraDeshacer(NumeroDeshacer) = New ZaldaRix.K2Drawing.Mascara(Imagen)
     End Sub
-    Sub Desace()
-        If NumeroDesacer = 0 Then
-            Imagen = New ZaldaRix.K2Drawing.Mascara(MascaraDesacer(0))
+    Sub Deshace()
+        If NumeroDeshacer = 0 Then
+            Imagen = New ZaldaRix.K2Drawing.Mascara(MascaraDeshacer(0))
             Beep()
         Else
-            NumeroDesacer -= 1
-            Imagen = New ZaldaRix.K2Drawing.Mascara(MascaraDesacer(NumeroDesacer))
+            NumeroDeshacer -= 1
+            Imagen = New ZaldaRix.K2Drawing.Mascara(MascaraDeshacer(NumeroDeshacer))
         End If
         PresentaResultado()
     End Sub
@@ -72,8 +72,8 @@ Public Class FormularioResultado
 
         ' Slot 0 holds the loaded image; undoing past it restores that image and beeps. The strokes
         ' of an earlier image are dropped.
-        MascaraDesacer(0) = New ZaldaRix.K2Drawing.Mascara(Imagen)
-        NumeroDesacer = 0
+        MascaraDeshacer(0) = New ZaldaRix.K2Drawing.Mascara(Imagen)
+        NumeroDeshacer = 0
     End Sub
 
     Private Sub PresentaResultado()
@@ -185,7 +185,7 @@ Public Class FormularioResultado
     Private Sub FormularioResultado_MouseUp(sender As Object, e As MouseEventArgs) Handles Me.MouseUp
         Pintar = False
 
-        If Pintado Then Call GuardaDesacer()
+        If Pintado Then Call GuardaDeshacer()
         Pintado = False
     End Sub
     Private Sub Pinta()
@@ -271,7 +271,7 @@ Public Class FormularioResultado
     Private Sub FormularioResultado_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
         e.Handled = True
         ' Chr(26) is Ctrl+Z; KeyPreview lets the form see it.
-        If e.KeyChar = Chr(26) Then Call Desace()
+        If e.KeyChar = Chr(26) Then Call Deshace()
     End Sub
 
 End Class

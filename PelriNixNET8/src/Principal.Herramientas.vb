@@ -46,13 +46,13 @@ Partial Public Class Principal
         CambiosEnProyecto = True
         AvanzaRetrocedeMascara(1)
         ' The undo snapshot is taken after the swap.
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
 
     Private Sub BDetras_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BDetras.Click
         CambiosEnProyecto = True
         AvanzaRetrocedeMascara(-1)
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
 #End Region
 #Region "Textos"
@@ -214,12 +214,12 @@ Partial Public Class Principal
     ''' amplitude on each side; Nivel 100 and Amplitud 20 give 185 to 225.
     ''' </summary>
     Private Sub PresentaUmbral()
-        Dim Imagen As New K2Drawing.ImagenArgb(8, 133 * 2 + 1)
-        Imagen.Clear(New ColorArgb(255, 100, 100, 100))
+        Dim Imagen As New K2Drawing.ImagenARGB(8, 133 * 2 + 1)
+        Imagen.Clear(New ColorARGB(255, 100, 100, 100))
         Dim I As Integer
-        Dim ColorPixel As ColorArgb
-        Dim Oro As New ColorArgb(System.Drawing.Color.Gold)
-        Dim Gris As New ColorArgb(System.Drawing.Color.DimGray)
+        Dim ColorPixel As ColorARGB
+        Dim Oro As New ColorARGB(System.Drawing.Color.Gold)
+        Dim Gris As New ColorARGB(System.Drawing.Color.DimGray)
         Dim NivelInferior As Integer
         Dim NivelSuperior As Integer
         NivelInferior = CInt(BUmbralNivelGrises.Value * 2.05 - BUmbralAmplitudGrises.Value)
@@ -244,7 +244,7 @@ Partial Public Class Principal
             ' Inverts the row mapping to recover each row's grey level. The fill is drawn at half
             ' alpha.
             Gris2 = CInt(255 - I / 1.04)
-            ColorPixel = New ColorArgb(128, Gris2, Gris2, Gris2)
+            ColorPixel = New ColorARGB(128, Gris2, Gris2, Gris2)
             Dim X As Integer
             For X = 1 To 6
                 Imagen.Pixel(X, I) = ColorPixel
@@ -269,44 +269,44 @@ Partial Public Class Principal
     ''' Per-mask undo stack holding the mask plus 23 control values. The count is incremented before
     ''' storing, so snapshots fill from slot 1 up.
     ''' </summary>
-    Private Sub GuardaDesacer()
+    Private Sub GuardaDeshacer()
         Dim M As Integer = MascaraSeleccionada
-        NumeroDesacer(M) += 1
+        NumeroDeshacer(M) += 1
         Dim I As Integer
         Dim J As Integer
         ' The count is capped at 20, so once full the newest snapshot always lands in slot 20.
-        If NumeroDesacer(M) > 20 Then
-            NumeroDesacer(M) = 20
+        If NumeroDeshacer(M) > 20 Then
+            NumeroDeshacer(M) = 20
             For I = 0 To 19
-                MascaraDesacer(M, I) = MascaraDesacer(M, I + 1)
+                MascaraDeshacer(M, I) = MascaraDeshacer(M, I + 1)
                 For J = 0 To 22
-                    ControlesMascaraDesacer(M, I, J) = ControlesMascaraDesacer(M, I + 1, J)
+                    ControlesMascaraDeshacer(M, I, J) = ControlesMascaraDeshacer(M, I + 1, J)
                 Next
             Next
         End If
         ' The snapshot is a new Mascara built from the current one rather than the live object.
-        MascaraDesacer(M, NumeroDesacer(M)) = New Mascara(Mascara(M))
+        MascaraDeshacer(M, NumeroDeshacer(M)) = New Mascara(Mascara(M))
         Dim K As Integer
         For K = 0 To 22
-            ControlesMascaraDesacer(M, NumeroDesacer(M), K) = ControlesMascara(M, K)
+            ControlesMascaraDeshacer(M, NumeroDeshacer(M), K) = ControlesMascara(M, K)
         Next
     End Sub
     ''' <summary>
     ''' Restores the snapshot one below the newest. With fewer than two snapshots the count is left
     ''' unchanged and only a beep results.
     ''' </summary>
-    Private Sub Desace()
+    Private Sub Deshace()
         Dim M As Integer = MascaraSeleccionada
-        NumeroDesacer(M) -= 1
+        NumeroDeshacer(M) -= 1
         Dim I As Integer
-        If NumeroDesacer(M) < 1 Then
-            NumeroDesacer(M) += 1
+        If NumeroDeshacer(M) < 1 Then
+            NumeroDeshacer(M) += 1
             Beep()
             Exit Sub
         End If
-        Mascara(M) = New Mascara(MascaraDesacer(M, NumeroDesacer(M)))
+        Mascara(M) = New Mascara(MascaraDeshacer(M, NumeroDeshacer(M)))
         For I = 0 To 22
-            ControlesMascara(M, I) = ControlesMascaraDesacer(M, NumeroDesacer(M), I)
+            ControlesMascara(M, I) = ControlesMascaraDeshacer(M, NumeroDeshacer(M), I)
         Next
         ' Controls are reloaded from the restored values before effects are recomputed.
         CargaControlesMascara()

@@ -70,16 +70,16 @@ Partial Public Class Principal
     End Sub
     Private Sub AgregaMascara(ByVal Location As Point)
         ' Slot 16 holds the brush size of the selected mask.
-        Dim Cambio As Integer = ControlesMascara(MascaraSeleccionada, 16)
-        Dim Muestra As Point = New Point(LX, LY)
+        Dim TamañoPincel As Integer = ControlesMascara(MascaraSeleccionada, 16)
+        Dim Limite As Point = New Point(LX, LY)
         ' Brush positions are relative to the top-left of Cuadro1.
-        Dim PosicioPincel As Point = New Point(Location.X - Cuadro1.Left, Location.Y - Cuadro1.Top)
-        If OMascaraManualSumar.Checked = True Then Mascara(MascaraSeleccionada).SumaPincel(Mascara(0), Muestra, PosicioPincel, Cambio)
-        If OMascaraManualRestar.Checked = True Then Mascara(MascaraSeleccionada).RestaPincel(Mascara(0), Muestra, PosicioPincel, Cambio)
+        Dim Pincel As Point = New Point(Location.X - Cuadro1.Left, Location.Y - Cuadro1.Top)
+        If OMascaraManualSumar.Checked = True Then Mascara(MascaraSeleccionada).SumaPincel(Mascara(0), Limite, Pincel, TamañoPincel)
+        If OMascaraManualRestar.Checked = True Then Mascara(MascaraSeleccionada).RestaPincel(Mascara(0), Limite, Pincel, TamañoPincel)
         ' The sensitivity slider is inverted before it is passed on, so a higher slider value
         ' passes a smaller number.
-        If OMascaraAutomaticaSumar.Checked = True Then Mascara(MascaraSeleccionada).SumaPincelAutomatico(Mapa, Mascara(0), Muestra, PosicioPincel, Cambio, 21 - BSensibilidadAutomatico.Value)
-        If OMascaraAutomaticaRestar.Checked = True Then Mascara(MascaraSeleccionada).RestaPincelAutomatico(Mapa, Mascara(0), Muestra, PosicioPincel, Cambio, 21 - BSensibilidadAutomatico.Value)
+        If OMascaraAutomaticaSumar.Checked = True Then Mascara(MascaraSeleccionada).SumaPincelAutomatico(Mapa, Mascara(0), Limite, Pincel, TamañoPincel, 21 - BSensibilidadAutomatico.Value)
+        If OMascaraAutomaticaRestar.Checked = True Then Mascara(MascaraSeleccionada).RestaPincelAutomatico(Mapa, Mascara(0), Limite, Pincel, TamañoPincel, 21 - BSensibilidadAutomatico.Value)
     End Sub
     Private Sub Principal_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Dim Texto As String
@@ -94,7 +94,7 @@ Partial Public Class Principal
         ' Character 26 is what Ctrl+Z produces in KeyPress, and it runs undo.
         If e.KeyChar = ChrW(26) Then
             e.Handled = True
-            Desace()
+            Deshace()
         End If
     End Sub
     Private Sub Principal_MouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDoubleClick
@@ -164,7 +164,7 @@ Partial Public Class Principal
             If MascarasActivas = True And MascaraSeleccionada <> 0 Then
                 CrearMascara = False
                 PresentaResultado()
-                GuardaDesacer()
+                GuardaDeshacer()
             End If
         End If
     End Sub
@@ -396,14 +396,12 @@ Partial Public Class Principal
             ImagenOrigen = New Bitmap(FicheroImagen.FileName, True)
             TamañoOriginal1X = ImagenOrigen.Width
             TamañoOriginal1Y = ImagenOrigen.Height
-            Dim _AmpliacionMaxima As Double
             Dim WAmax, HAmax As Double
             ' Limits zoom so that the longer side becomes at most 2000 px. A 4000x1000 image gives
             ' 0.5 and 2, and 0.5 is kept.
             WAmax = 2000 / TamañoOriginal1X
             HAmax = 2000 / TamañoOriginal1Y
-            If WAmax < HAmax Then _AmpliacionMaxima = WAmax Else _AmpliacionMaxima = HAmax
-            AmpliacionMaxima = _AmpliacionMaxima
+            If WAmax < HAmax Then AmpliacionMaxima = WAmax Else AmpliacionMaxima = HAmax
             TamañoOriginalAmpliadoX = TamañoOriginal1X
             TamañoOriginalAmpliadoY = TamañoOriginal1Y
             If ImagenOrigenAmpliado Is Nothing = False Then ImagenOrigenAmpliado.Dispose()
@@ -555,8 +553,8 @@ Partial Public Class Principal
             DesbloqueaEdicionMascara()
             ' The undo count is reset before the first state is stored, so undo cannot go back
             ' past the mask's creation.
-            NumeroDesacer(MascaraSeleccionada) = 0
-            GuardaDesacer()
+            NumeroDeshacer(MascaraSeleccionada) = 0
+            GuardaDeshacer()
         End If
     End Sub
     Private Sub GuardaControlesMascara()

@@ -66,7 +66,7 @@ Partial Public Class Principal
 
         ' Saving the undo state on release gives one undo step per drag rather than one per scroll
         ' tick.
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BBrillo_Scroll(sender As Object, e As EventArgs) Handles BBrillo.Scroll
         CambiosEnProyecto = True
@@ -78,7 +78,7 @@ Partial Public Class Principal
     End Sub
     Private Sub BContraste_MouseUp(sender As Object, e As MouseEventArgs) Handles BContraste.MouseUp
         If MascarasActivas And MascaraSeleccionada <> 0 Then Timer1.Start()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BContraste_Scroll(sender As Object, e As EventArgs) Handles BContraste.Scroll
         CambiosEnProyecto = True
@@ -90,7 +90,7 @@ Partial Public Class Principal
     End Sub
     Private Sub BColor_MouseUp(sender As Object, e As MouseEventArgs) Handles BColor.MouseUp
         If MascarasActivas And MascaraSeleccionada <> 0 Then Timer1.Start()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BColor_Scroll(sender As Object, e As EventArgs) Handles BColor.Scroll
         CambiosEnProyecto = True
@@ -102,7 +102,7 @@ Partial Public Class Principal
     End Sub
     Private Sub BMatiz_MouseUp(sender As Object, e As MouseEventArgs) Handles BMatiz.MouseUp
         If MascarasActivas And MascaraSeleccionada <> 0 Then Timer1.Start()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BMatiz_Scroll(sender As Object, e As EventArgs) Handles BMatiz.Scroll
         CambiosEnProyecto = True
@@ -114,7 +114,7 @@ Partial Public Class Principal
     End Sub
     Private Sub BGananciaRojos_MouseUp(sender As Object, e As MouseEventArgs) Handles BGananciaRojos.MouseUp
         If MascarasActivas And MascaraSeleccionada <> 0 Then Timer1.Start()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BRojos_Scroll(sender As Object, e As EventArgs) Handles BGananciaRojos.Scroll
         CambiosEnProyecto = True
@@ -126,7 +126,7 @@ Partial Public Class Principal
     End Sub
     Private Sub BGananciaVerdes_MouseUp(sender As Object, e As MouseEventArgs) Handles BGananciaVerdes.MouseUp
         If MascarasActivas And MascaraSeleccionada <> 0 Then Timer1.Start()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BVerdes_Scroll(sender As Object, e As EventArgs) Handles BGananciaVerdes.Scroll
         CambiosEnProyecto = True
@@ -138,7 +138,7 @@ Partial Public Class Principal
     End Sub
     Private Sub BGananciaAzules_MouseUp(sender As Object, e As MouseEventArgs) Handles BGananciaAzules.MouseUp
         If MascarasActivas And MascaraSeleccionada <> 0 Then Timer1.Start()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BAzules_Scroll(sender As Object, e As EventArgs) Handles BGananciaAzules.Scroll
         CambiosEnProyecto = True
@@ -251,32 +251,32 @@ Partial Public Class Principal
         ' undo state is saved.
         BBrillo.Value = 0
         CambiosEfectos()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BZeroContraste_Click(sender As Object, e As EventArgs) Handles BZeroContraste.Click
         CambiosEnProyecto = True
         BContraste.Value = 0
         CambiosEfectos()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BZeroColor_Click(sender As Object, e As EventArgs) Handles BZeroColor.Click
         CambiosEnProyecto = True
         BColor.Value = 0
         CambiosEfectos()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BZeroMatiz_Click(sender As Object, e As EventArgs) Handles BZeroMatiz.Click
         CambiosEnProyecto = True
         BMatiz.Value = 0
         CambiosEfectos()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
 
     Private Sub BZeroRojos_Click(sender As Object, e As EventArgs) Handles BZeroRojos.Click
         CambiosEnProyecto = True
         BGananciaRojos.Value = 0
         CambiosEfectos()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
 
     Private Sub BZeroVerdes_Click(sender As Object, e As EventArgs) Handles BZeroVerdes.Click
@@ -284,17 +284,17 @@ Partial Public Class Principal
         BGananciaVerdes.Value = 0
 
         CambiosEfectos()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
 
     Private Sub BZeroAzules_Click(sender As Object, e As EventArgs) Handles BZeroAzules.Click
         CambiosEnProyecto = True
         BGananciaAzules.Value = 0
         CambiosEfectos()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BUmbralBorde_MouseUp(sender As Object, e As MouseEventArgs) Handles BUmbralBorde.MouseUp
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
 
     Private Sub BUmbralBorde_Scroll(sender As Object, e As EventArgs) Handles BUmbralBorde.Scroll
@@ -305,11 +305,11 @@ Partial Public Class Principal
     Private Sub LineOne_CheckedChanged(sender As Object, e As EventArgs) Handles LineOne.CheckedChanged
         GuardaControlesMascara()
         PresentaResultado()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
 
     Private Sub BUmbralNivelGrises_MouseUp(sender As Object, e As MouseEventArgs) Handles BUmbralNivelGrises.MouseUp
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BUmbralNivelGrises_Scroll(sender As Object, e As EventArgs) Handles BUmbralNivelGrises.Scroll
         CambiosEnProyecto = True
@@ -319,7 +319,7 @@ Partial Public Class Principal
     End Sub
 
     Private Sub BUmbralAmplitudGrises_MouseUp(sender As Object, e As MouseEventArgs) Handles BUmbralAmplitudGrises.MouseUp
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BUmbralAmplitudGrises_Scroll(sender As Object, e As EventArgs) Handles BUmbralAmplitudGrises.Scroll
         CambiosEnProyecto = True
@@ -338,19 +338,19 @@ Partial Public Class Principal
     Private Sub RellenoMascara_SelectedIndexChanged(sender As Object, e As EventArgs) Handles RellenoMascara.SelectedIndexChanged
         GuardaControlesMascara()
         PresentaResultado()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BAumentarGrosor_Click(sender As Object, e As EventArgs) Handles BAumentarGrosor.Click
         CambiosEnProyecto = True
         Mascara(MascaraSeleccionada).AumentaGrosorMascara
         PresentaResultado()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BDisminuirGrosor_Click(sender As Object, e As EventArgs) Handles BDisminuirGrosor.Click
         CambiosEnProyecto = True
         Mascara(MascaraSeleccionada).DisminuyeGrosorMascara
         PresentaResultado()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BordeMascara_MouseClick(sender As Object, e As MouseEventArgs) Handles BordeMascara.MouseClick
         CambiosEnProyecto = True
@@ -358,13 +358,13 @@ Partial Public Class Principal
     Private Sub BordeMascara_SelectedIndexChanged(sender As Object, e As EventArgs) Handles BordeMascara.SelectedIndexChanged
         GuardaControlesMascara()
         PresentaResultado()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BInvertirMascara_Click(sender As Object, e As EventArgs) Handles BInvertirMascara.Click
         CambiosEnProyecto = True
         Mascara(MascaraSeleccionada).InivierteMascara(Mascara(0))
         PresentaResultado()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BloqueaEdicionMascara()
         OMascaraAutomaticaSumar.Enabled = False
@@ -558,7 +558,7 @@ Partial Public Class Principal
         GuardaControlesMascara()
         PresentaUmbral()
         PresentaResultado()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BCogerMuestra2_Click_2(sender As Object, e As EventArgs) Handles BCogerMuestra2.Click
         CambiosEnProyecto = True
@@ -572,7 +572,7 @@ Partial Public Class Principal
         CogerMuestraMascara = True
     End Sub
     Private Sub BSensibilidadMuestra_MouseUp(sender As Object, e As MouseEventArgs) Handles BSensibilidadMuestra.MouseUp
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BSensibilidadMuestra_Scroll(sender As Object, e As EventArgs) Handles BSensibilidadMuestra.Scroll
         CambiosEnProyecto = True
@@ -699,7 +699,7 @@ Partial Public Class Principal
 
 
 
-        GuardaDesacer()
+        GuardaDeshacer()
 
 
     End Sub
@@ -779,21 +779,21 @@ Partial Public Class Principal
 
     Private Sub BSubir_MouseUp(sender As Object, e As MouseEventArgs) Handles BSubir.MouseUp
         Timer2.Stop()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BBajar_MouseUp(sender As Object, e As MouseEventArgs) Handles BBajar.MouseUp
         Timer2.Stop()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
     Private Sub BDerecha_MouseUp(sender As Object, e As MouseEventArgs) Handles BDerecha.MouseUp
         Timer2.Stop()
-        GuardaDesacer()
+        GuardaDeshacer()
 
     End Sub
 
     Private Sub BIzquierda_MouseUp(sender As Object, e As MouseEventArgs) Handles BIzquierda.MouseUp
         Timer2.Stop()
-        GuardaDesacer()
+        GuardaDeshacer()
     End Sub
 
     Private Sub Timer3_Tick(sender As Object, e As EventArgs) Handles Timer3.Tick

@@ -436,8 +436,8 @@ Partial Public Class Principal
         ' La mascara ya tiene forma: el aviso de mascara vacia no parpadea.
         Timer3.Stop()
         LabelSinMascara.ForeColor = Color.DimGray
-        NumeroDesacer(MascaraSeleccionada) = 0
-        GuardaDesacer()
+        NumeroDeshacer(MascaraSeleccionada) = 0
+        GuardaDeshacer()
         PresentaResultado()
     End Sub
 #End Region

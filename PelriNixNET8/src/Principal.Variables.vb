@@ -31,13 +31,13 @@ Partial Public Class Principal
     ''' VB upper bounds are inclusive, so this holds 481 entries, one more than the 480-pixel width.
     ''' </summary>
     Dim BordeVertical(480) As Integer
-    Dim NumeroDesacer(15) As Integer
-    Dim MascaraDesacer(15, 20) As K2Drawing.Mascara
+    Dim NumeroDeshacer(15) As Integer
+    Dim MascaraDeshacer(15, 20) As K2Drawing.Mascara
     ''' <summary>
     ''' The undo copies use the same 23 control values per mask as ControlesMascara, with 21 steps
-    ''' for each of the 16 masks, alongside MascaraDesacer.
+    ''' for each of the 16 masks, alongside MascaraDeshacer.
     ''' </summary>
-    Dim ControlesMascaraDesacer(15, 20, 22) As Short
+    Dim ControlesMascaraDeshacer(15, 20, 22) As Short
     Dim Resultado As New K2Drawing.Mascara(480, 256)
     Dim WithEvents EdicionResultado As New FormularioResultado
     Dim WithEvents OpcionesCodigo As New CrearCodigo
